@@ -146,17 +146,17 @@ Public Class CertificadosX509Lib
             Dim certBytes As Byte() = My.Computer.FileSystem.ReadAllBytes(argArchivo)
             If String.IsNullOrEmpty(xPass) Then
                 ' Manejo para certificados sin contraseña
-                objCert.Import(certBytes)
+                objCert = New X509Certificate2(certBytes)
                 xPass = ""
                 xError = ""
             Else
                 Try
                     ' Intentar importar el certificado con la contraseña
-                    objCert.Import(certBytes, xPass, X509KeyStorageFlags.Exportable)
+                    objCert = New X509Certificate2(certBytes, xPass, X509KeyStorageFlags.Exportable)
                     xError = ""
                 Catch ex As System.Security.Cryptography.CryptographicException
                     ' Manejo de error en caso de importar con contraseña inválida, intentando sin ella
-                    objCert.Import(certBytes)
+                    objCert = New X509Certificate2(certBytes)
                     xPass = ""
                     xError = "Error al importar con clave, se reintentó sin clave. - " & ex.Message
                 End Try

@@ -1,7 +1,6 @@
 Imports System.Runtime.InteropServices
 
 <System.Serializable()> _
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass()> _
 Public Class DALSATRA_WSBFE
 

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 <System.Serializable()> _
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass()> _
 Public Class DALSATRA_WSFE
 

@@ -125,6 +125,14 @@ Partial Public Class FE_Login
         End If
     End Sub
 
+    ''' <summary>
+    ''' This overload skips the Serializar folder and only reaches FE_Registro, passing an empty
+    ''' string as the invoice number.
+    ''' </summary>
+    Public Sub Salida_Serializar(ByVal xTexto As String, ByVal xNombre As String)
+        If Not lFE_Registro Is Nothing Then lFE_Registro.Registrar("", xNombre, xTexto)
+    End Sub
+
     Public Sub Salida_Serializar(ByVal oSalida As Object, ByVal oType As Type, ByVal Nombre As String)
         Salida_Serializar(oSalida, oType, Nombre, 0)
     End Sub
@@ -324,7 +332,7 @@ Partial Public Class FE_Login
     ''' <summary>
     ''' Obtiene el Ticket de Acceso, reutilizando el vigente o solicitando uno nuevo al WSAA.
     ''' </summary>
-    Public Function Obtener_TA() As FE_LoginTicket
+    Public Overloads Function Obtener_TA() As FE_LoginTicket
         Dim xReturn As Boolean = False
         If cPB_Show = True Then
             cPB.Show()

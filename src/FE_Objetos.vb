@@ -695,12 +695,12 @@ End Class
         End Set
     End Property
     Public Sub Leer_Respuesta()
-        Dim Respuesta As New Xml.XmlDocument
+        Dim Respuesta As New System.Xml.XmlDocument
         Respuesta.LoadXml(TextoPlano)
         ' Walks only the document's top-level nodes, so in practice it matches the root
         ' element by name, ignoring case. Any other root leaves Comprobantes and Errores
         ' empty.
-        For Each xChild As Xml.XmlNode In Respuesta.ChildNodes
+        For Each xChild As System.Xml.XmlNode In Respuesta.ChildNodes
             Select Case xChild.Name.ToUpper
                 Case "TBCOMPROBANTE"
                     Comprobantes.Leer(xChild)
@@ -779,7 +779,7 @@ Public Class DALSATRA_FELogin_Error
         If Error_Code = DALSATRA_FELogin_Error_Codes.GESFE_Err_Login_Generico Then
             xRetorno = Error_Original.Message
         Else
-            xRetorno = DALSATRA_FEWS_Error.Codigo_a_MSG(Error_Code) + vbCrLf + Error_Original.Message
+            xRetorno = Codigo_a_MSG(Error_Code) + vbCrLf + Error_Original.Message
         End If
         Return xRetorno
     End Function
