@@ -29,12 +29,12 @@ Public Class FE_LoginTicket
     <System.Xml.Serialization.XmlIgnore>
     Public Property Certificado_Password As String = Nothing
     Public XmlStrLoginTicketRequestTemplate As String = "<loginTicketRequest>" + "<header>" + "<uniqueId></uniqueId>" + "<generationTime></generationTime>" + "<expirationTime></expirationTime>" + "</header>" + "<service></service>" + "</loginTicketRequest>"
-    Public xCertificado As System.Security.Cryptography.X509Certificates.X509Certificate2
+    <System.Xml.Serialization.XmlIgnore> Public xCertificado As System.Security.Cryptography.X509Certificates.X509Certificate2
     Private Shared _globalUniqueID As UInt32 = 0  ' OJO! NO ES THREAD-SAFE 
 
     Private lFE_Registro As Object
 
-    Public Property FE_Registro As Object
+    <System.Xml.Serialization.XmlIgnore> Public Property FE_Registro As Object
         Set(value As Object)
             lFE_Registro = value
         End Set

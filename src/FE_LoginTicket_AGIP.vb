@@ -40,7 +40,7 @@ Public Class FE_LoginTicket_AGIP
     Public XmlStrLoginTicketRequestTemplate As String = XML_STR_LOGIN_TICKET_REQUEST_TEMPLATE
 
 
-    Public xCertificado As X509Certificate2
+    <XmlIgnore()> Public xCertificado As X509Certificate2
     Private _verboseMode As Boolean = True
     ''' <summary>
     ''' Marked XmlIgnore so the password is left out when Me is serialized to the debug folder.
@@ -198,7 +198,7 @@ Public Class FE_LoginTicket_AGIP
         End Set
     End Property
     Private lFE_Registro
-    Public Property FE_Registro As Object
+    <XmlIgnore()> Public Property FE_Registro As Object
         Get
             Return lFE_Registro
         End Get

@@ -2,7 +2,7 @@ Imports System.Security.Cryptography
 Imports System.Security.Cryptography.Pkcs
 
 Public Class FoundationTests
-    Friend Shared ReadOnly Pfx As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "CE_20111111112.pfx")
+
 
     <Fact>
     Public Sub Serializaciones_write_read_and_object_round_trip()
