@@ -83,6 +83,15 @@ Namespace My
                 Return CType(Me("DALSATRA_FE_WSPSA5_PersonaServiceA5"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://wswhomo.afip.gov.ar/wsfev1/service.asmx")>
+        Public ReadOnly Property DALSATRA_FE_WSFEv1_Service() As String
+            Get
+                Return CType(Me("DALSATRA_FE_WSFEv1_Service"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
