@@ -84,4 +84,12 @@ Public Class FoundationTests
         Assert.Equal("Debe limpiarse la clave del certificado" & vbCrLf & "clave mala", lgCod.Full_Error())
         Assert.Equal("clave mala", New DALSATRA_FELogin_Error("x", New Exception("clave mala")).Full_Error())
     End Sub
+
+    <Fact>
+    Public Sub Libreria_names_this_library_and_its_version_number()
+        Dim lib1 As FE_AssemblyName = New FE_Login().Libreria
+        Assert.Equal("DALSATRA.FE", lib1.Name)
+        Dim v As Version = lib1.Version
+        Assert.Equal((v.Build + v.Minor * 100 + v.Major * 10000) * 10, lib1.Versionado)
+    End Sub
 End Class
