@@ -29,7 +29,8 @@ Public Class Server
 
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
-        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)}
+        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
+        {"/wsfe/service.asmx", Soap(AddressOf Wsfe.Service)}
     }
 
     Private listener As HttpListener
