@@ -242,6 +242,9 @@ Partial Public Class DALSATRA_WSFEV1
 
         End Try
     End Sub
+    Public Sub Salida_Serializar(ByVal xTexto As String, ByVal xNombre As String)
+        If Not lFE_Registro Is Nothing Then lFE_Registro.Registrar("", xNombre, xTexto)
+    End Sub
     Public Property WS_URL As String
         Get
             Return lws_URL
@@ -374,7 +377,7 @@ Partial Public Class DALSATRA_WSFEV1
         Catch ex As Exception
 
         End Try
-        Salida_Serializar(oResp, GetType(DALSATRA.FE.WSFEv1.FECAEResponse), "CPBTv1_Respuesta", xNRO, ID_Servicio, xResul)
+        Salida_Serializar(oResp, GetType(DALSATRA.FE.WSFEv1.FECAEResponse), "CPBTv1_Respuesta", xNRO, ID_Servicio, Nothing, xResul)
         Return oResp
     End Function
     Public Function FE_Procesar_CPBT_Serializado(ByVal oCPBT As Object, ByVal SoloSerializar As Boolean) As DALSATRA.FE.WSFEv1.FECAEResponse
@@ -722,10 +725,14 @@ Partial Public Class DALSATRA_WSFEV1
     End Function
     ''' <summary>
     ''' This overload takes Int64 and Date arguments by reference. They are passed to the String
-    ''' overload, and the values are converted back to the caller's variables when it returns.
+    ''' overload, and the values are converted back to the caller's variables when it returns; the
+    ''' due date is read as the service's yyyyMMdd text.
     ''' </summary>
     Public Function FE_Comprobantes_Anterioresx(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Int64, ByRef xFCE_CAE As Int64, ByRef xFCE_Venc As Date) As DALSATRA.FE.WSFEv1.FECompConsultaResponse
-        Return FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, oCPBT, xFCE_ID, xFCE_CAE, xFCE_Venc)
+        Dim xVenc As String = Nothing
+        Dim oResp As DALSATRA.FE.WSFEv1.FECompConsultaResponse = FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, oCPBT, xFCE_ID, xFCE_CAE, xVenc)
+        If Not String.IsNullOrEmpty(xVenc) Then xFCE_Venc = Date.ParseExact(xVenc, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+        Return oResp
     End Function
     Public Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As String, ByRef xFCE_CAE As String, ByRef xFCE_Venc As String) As DALSATRA.FE.WSFEv1.FECompConsultaResponse
         Try
@@ -775,7 +782,7 @@ Partial Public Class DALSATRA_WSFEV1
                 ' overwritten with the values the service holds.
                 If Not oCPBT Is Nothing Then
                     With oCPBT
-                        .Fecha_cbte = xResp.ResultGet.CbteFch
+                        .Fecha_cbte = Date.ParseExact(xResp.ResultGet.CbteFch, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                         .Tipo_cbte = xResp.ResultGet.CbteTipo
                         .Punto_vta = xResp.ResultGet.PtoVta
                         .Cbte_nro = xResp.ResultGet.CbteDesde

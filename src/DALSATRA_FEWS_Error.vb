@@ -59,7 +59,7 @@ Public Class DALSATRA_FEWS_Error
         lRet = lRet & Me.Error_Original.Message & vbLf
         lRet = lRet & Me.Error_Original.Source & vbLf
         lRet = lRet & Me.Error_Original.StackTrace & vbLf
-        lRet = lRet & Me.Error_Original.TargetSite.ToString & vbLf
+        lRet = lRet & Me.Error_Original.TargetSite?.ToString & vbLf
         Return lRet
     End Function
     ''' <summary>

@@ -41,6 +41,8 @@ Public Class FE_Comprobante
 
     Public Imp_moneda_Id As String '"Imp_moneda_Id": "PES",
     Public Imp_moneda_ctz = 0           '    "Imp_moneda_ctz": 1,
+    Public CanMisMonExt As String       '   "S" or "N": paid in the same foreign currency.
+    Public Condicion_IVA_Receptor_Id = 0
 
     '    "Fecha_cbte": "1999-12-31",
     Public fecha_cbte As DateTime

@@ -29,7 +29,8 @@ Public Class Server
 
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
-        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)}
+        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
+        {"/wsfev1/service.asmx", Soap(AddressOf Wsfev1.Operar)}
     }
 
     Private listener As HttpListener
