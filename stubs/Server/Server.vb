@@ -31,7 +31,8 @@ Public Class Server
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
         {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
         {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)},
-        {"/wsfe/service.asmx", Soap(AddressOf Wsfe.Service)}
+        {"/wsfe/service.asmx", Soap(AddressOf Wsfe.Service)},
+        {"/wsfev1/service.asmx", Soap(AddressOf Wsfev1.Operar)}
     }
 
     Private listener As HttpListener
