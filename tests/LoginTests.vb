@@ -68,4 +68,16 @@ Public Class LoginTests
         e = Assert.Throws(Of DALSATRA_FELogin_Error)(Function() agip.Obtener_TA(Pfx, "wsfe"))
         Assert.Equal(DALSATRA_FELogin_Error_Codes.GESFE_Err_Error_De_Certificado, e.Error_Code)
     End Sub
+
+    <Fact>
+    Public Sub Obtener_TA_shows_the_progress_window_while_it_runs()
+        Dim login As New FE_Login With {.Certificado_Password = "clave", .Verbose = False, .cPB_Show = True}
+        login.URLWSAA = Url & "ws/services/LoginCms"
+        Dim estados As New List(Of Boolean)
+        AddHandler login.cPB.VisibleChanged, Sub() estados.Add(login.cPB.Visible)
+        login.Obtener_TA(Pfx, "wsfe")
+        Assert.Equal({True, False}, estados.ToArray())
+        Assert.Equal(3, login.cPB.ProgressBar1.Value)
+        login.cPB.Close()
+    End Sub
 End Class
