@@ -158,7 +158,7 @@ Public Class DALSATRA_FERemito_Electronico
             If xRespuesta = "" Then
                 xRespuesta = "Obteniendo REQUEST"
                 If Me.Testing Then
-                    lHttpWR_Rta = Procesos.requestHTTP("http://cot.test.arba.gov.ar/TransporteBienes/SeguridadCliente/presentarRemitos.do", params, "", "", "")
+                    lHttpWR_Rta = Procesos.requestHTTP(My.MySettings.Default.DALSATRA_FE_ARBA_PresentarRemitos, params, "", "", "")
                 Else
                     lHttpWR_Rta = Procesos.requestHTTP("https://cot.arba.gov.ar/TransporteBienes/SeguridadCliente/presentarRemitos.do", params, "", "", "")
                 End If

@@ -418,10 +418,8 @@ Public Class DALSATRA_FEARBA_IIBB_Pedido
         Dim hash As Byte() = MyMD5CryptoServiceProvider.Hash
         Dim output As New System.Text.StringBuilder()
         For Each hashByte As Byte In hash
-            ' "X1" gives uppercase hex with at least one digit, so a byte 0x0A adds "A" and
-            ' 0xAB adds "AB". The result is 16 to 32 characters long and does not match
-            ' GetMd5Hash's lowercase two-digit form.
-            output.Append(String.Format("{0:X1}", hashByte))
+            ' Two lowercase hex digits per byte, as in GetMd5Hash: the name carries all 32 digits.
+            output.Append(String.Format("{0:x2}", hashByte))
         Next
         myMd5Hash = output.ToString()
         If xRenombrar = True Then
@@ -542,7 +540,7 @@ End Class
 
         Dim xParam() As Procesos.tParam = {xSol, xPass1, xFile}
         If Testing Then
-            archivoRequest = Procesos.requestHTTP("https://dfe.test.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioDescargaPadron.do", xParam, "", "", "")
+            archivoRequest = Procesos.requestHTTP(My.MySettings.Default.DALSATRA_FE_ARBA_DescargaPadron, xParam, "", "", "")
         Else
             archivoRequest = Procesos.requestHTTP("https://dfe.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioDescargaPadron.do", xParam, "", "", "")
         End If
@@ -605,7 +603,7 @@ End Class
 
         Dim xParam() As Procesos.tParam = {xSol, xPass1, xFile}
         If Testing Then
-            archivoRequest = Procesos.requestHTTP("https://dfe.test.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioConsulta.do", xParam, "", "", "")
+            archivoRequest = Procesos.requestHTTP(My.MySettings.Default.DALSATRA_FE_ARBA_Consulta, xParam, "", "", "")
         Else
             archivoRequest = Procesos.requestHTTP("https://dfe.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioConsulta.do", xParam, "", "", "")
         End If

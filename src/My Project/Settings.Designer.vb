@@ -92,6 +92,33 @@ Namespace My
                 Return CType(Me("DALSATRA_FE_WSFEv1_Service"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://dfe.test.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioDescargaPadron.do")>
+        Public ReadOnly Property DALSATRA_FE_ARBA_DescargaPadron() As String
+            Get
+                Return CType(Me("DALSATRA_FE_ARBA_DescargaPadron"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://dfe.test.arba.gov.ar/DomicilioElectronico/SeguridadCliente/dfeServicioConsulta.do")>
+        Public ReadOnly Property DALSATRA_FE_ARBA_Consulta() As String
+            Get
+                Return CType(Me("DALSATRA_FE_ARBA_Consulta"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://cot.test.arba.gov.ar/TransporteBienes/SeguridadCliente/presentarRemitos.do")>
+        Public ReadOnly Property DALSATRA_FE_ARBA_PresentarRemitos() As String
+            Get
+                Return CType(Me("DALSATRA_FE_ARBA_PresentarRemitos"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -29,7 +29,10 @@ Public Class Server
 
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
-        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)}
+        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
+        {"/domicilioelectronico/seguridadcliente/dfeserviciodescargapadron.do", AddressOf Arba.DescargaPadron},
+        {"/domicilioelectronico/seguridadcliente/dfeservicioconsulta.do", AddressOf Arba.Consulta},
+        {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos}
     }
 
     Private listener As HttpListener
