@@ -32,7 +32,10 @@ Public Class Server
         {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
         {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)},
         {"/wsfe/service.asmx", Soap(AddressOf Wsfe.Service)},
-        {"/wsfev1/service.asmx", Soap(AddressOf Wsfev1.Operar)}
+        {"/wsfev1/service.asmx", Soap(AddressOf Wsfev1.Operar)},
+        {"/domicilioelectronico/seguridadcliente/dfeserviciodescargapadron.do", AddressOf Arba.DescargaPadron},
+        {"/domicilioelectronico/seguridadcliente/dfeservicioconsulta.do", AddressOf Arba.Consulta},
+        {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos}
     }
 
     Private listener As HttpListener
