@@ -209,10 +209,10 @@ Public Class DALSATRA_WSFEX
             If nUltimo > 0 Then
                 Try
                     Dim FE As String = oRes.FEXResult_LastCMP.Cbte_fecha
-                    ' Cbte_fecha is read as yyyyMMdd and rearranged as day/month/year. Date.Parse
-                    ' uses the current culture, and any parse failure leaves dFecha unchanged.
+                    ' Cbte_fecha is read as yyyyMMdd and rearranged as day/month/year, read the
+                    ' same in every culture. Any parse failure leaves dFecha unchanged.
                     FE = FE.Substring(6, 2) & "/" & FE.Substring(4, 2) & "/" & FE.Substring(0, 4)
-                    dFecha = Date.Parse(FE)
+                    dFecha = Date.ParseExact(FE, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
                 Catch ex As Exception
 
                 End Try
@@ -396,18 +396,18 @@ Public Class DALSATRA_WSFEX
 
             Salida_Serializar(oRes, GetType(WSFEX.FEXGetCMPResponse), "CPBT_Anterior_Respuesta", Cbte_nro)
             ' If the result is missing, ID and CAE stay at zero and xFCE_Venc keeps its incoming
-            ' value.
+            ' value. A 14-digit CAE does not fit the Integer and leaves it at zero.
             Try
                 xFCE_ID = oRes.FEXResultGet.Id
+                xFCE_Venc = Date.ParseExact(oRes.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                 xFCE_CAE = oRes.FEXResultGet.Cae
-                xFCE_Venc = oRes.FEXResultGet.Fch_venc_Cae
             Catch ex As Exception
             End Try
             ' Copies the authorized voucher back into the caller's object, field by field.
             If oCPBT IsNot Nothing Then
                 With oCPBT
                     .ID = oRes.FEXResultGet.Id
-                    .Fecha_cbte = oRes.FEXResultGet.Fecha_cbte
+                    .Fecha_cbte = Date.ParseExact(oRes.FEXResultGet.Fecha_cbte, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                     .Tipo_cbte = oRes.FEXResultGet.Tipo_cbte
                     .Punto_vta = oRes.FEXResultGet.Punto_vta
                     .Cbte_nro = oRes.FEXResultGet.Cbte_nro

@@ -216,11 +216,10 @@ Public Class DALSATRA_WSFEXv1
                 Try
                     Dim sFecha As String = oFE_Auth.FEXResult_LastCMP.Cbte_fecha
                     ' The service returns the date as yyyyMMdd, and it is rearranged to dd/MM/yyyy
-                    ' before Date.Parse. Date.Parse reads it with the current culture, so a
-                    ' culture that expects the month first gives another date or fails. A parse
-                    ' failure is ignored and dFecha keeps the caller's value.
+                    ' and read that way in every culture. A parse failure is ignored and dFecha
+                    ' keeps the caller's value.
                     sFecha = sFecha.Substring(6, 2) & "/" & sFecha.Substring(4, 2) & "/" & sFecha.Substring(0, 4)
-                    dFecha = Date.Parse(sFecha)
+                    dFecha = Date.ParseExact(sFecha, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
                 Catch ex As Exception
                 End Try
             End If
@@ -383,9 +382,10 @@ Public Class DALSATRA_WSFEXv1
 
             Try
                 ' A failed conversion skips the remaining lines; values already assigned stay.
+                ' A 14-digit CAE does not fit the Integer and leaves it at 0.
                 xFCE_ID = CType(oFE_Auth.FEXResultGet.Id, Integer)
+                xFCE_Venc = Date.ParseExact(oFE_Auth.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                 xFCE_CAE = CType(oFE_Auth.FEXResultGet.Cae, Integer)
-                xFCE_Venc = CType(oFE_Auth.FEXResultGet.Fch_venc_Cae, Date)
 
             Catch ex As Exception
 
@@ -396,7 +396,7 @@ Public Class DALSATRA_WSFEXv1
             If Not oCPBT Is Nothing Then
                 With oCPBT
                     .ID = oFE_Auth.FEXResultGet.Id
-                    .Fecha_cbte = oFE_Auth.FEXResultGet.Fecha_cbte
+                    .Fecha_cbte = Date.ParseExact(oFE_Auth.FEXResultGet.Fecha_cbte, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                     .Tipo_cbte = oFE_Auth.FEXResultGet.Cbte_tipo
                     .Punto_vta = oFE_Auth.FEXResultGet.Punto_vta
                     .Cbte_nro = oFE_Auth.FEXResultGet.Cbte_nro

@@ -29,7 +29,9 @@ Public Class Server
 
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
-        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)}
+        {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
+        {"/wsfex/service.asmx", Soap(AddressOf Wsfex.V0)},
+        {"/wsfexv1/service.asmx", Soap(AddressOf Wsfex.V1)}
     }
 
     Private listener As HttpListener
