@@ -35,7 +35,9 @@ Public Class Server
         {"/wsfev1/service.asmx", Soap(AddressOf Wsfev1.Operar)},
         {"/domicilioelectronico/seguridadcliente/dfeserviciodescargapadron.do", AddressOf Arba.DescargaPadron},
         {"/domicilioelectronico/seguridadcliente/dfeservicioconsulta.do", AddressOf Arba.Consulta},
-        {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos}
+        {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos},
+        {"/wsfex/service.asmx", Soap(AddressOf Wsfex.V0)},
+        {"/wsfexv1/service.asmx", Soap(AddressOf Wsfex.V1)}
     }
 
     Private listener As HttpListener
