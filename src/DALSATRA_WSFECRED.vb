@@ -247,8 +247,11 @@ Public Class DALSATRA_WSFECRED
 
     Public Function FE_Aceptar_Comprobante(ByVal xNum As Long)
         Dim lfecred As New WSFECRED.IdCtaCteType
-
-        Return FE_Aceptar_Comprobante
+        lfecred.codCtaCte = xNum
+        ' The account is looked up as receiver and accepted for the balance, currency and rate the
+        ' service reports; an account not found goes out without them and the service refuses it.
+        Dim lCmp As WSFECRED.ComprobanteType = If(FE_Consultar_Comprobantes(WSFECRED.RolSimpleType.Receptor, 0, 0, -1, New DateTime(1980, 1, 1), New DateTime(2099, 12, 31), xNum, -1).arrayComprobantes?.FirstOrDefault(), New WSFECRED.ComprobanteType)
+        Return FE_Aceptar_Comprobante(lfecred, Nothing, Nothing, Nothing, Nothing, WSFECRED.TipoCancelacionSimpleType.TOT, False, 0, False, 0, False, 0, False, lCmp.saldo, lCmp.codMoneda, lCmp.cotizacionMoneda)
     End Function
     Public Function FE_Aceptar_Comprobante(
         ByVal idCtaCte As WSFECRED.IdCtaCteType,

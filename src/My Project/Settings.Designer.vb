@@ -92,6 +92,15 @@ Namespace My
                 Return CType(Me("DALSATRA_FE_WSFEv1_Service"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://fwshomo.afip.gov.ar/wsfecred/FECredService")>
+        Public ReadOnly Property DALSATRA_FE_WSFECRED_FECredService() As String
+            Get
+                Return CType(Me("DALSATRA_FE_WSFECRED_FECredService"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

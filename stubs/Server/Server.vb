@@ -30,7 +30,8 @@ Public Class Server
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
         {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
-        {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)}
+        {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)},
+        {"/wsfecred/fecredservice", Soap(AddressOf Wsfecred.Operar)}
     }
 
     Private listener As HttpListener
@@ -84,6 +85,7 @@ Public Class Server
     ''' <summary>
     ''' A SOAP 1.1 route: op gets the element inside the Body and gives the element to answer
     ''' with; a Fault it throws is answered as a SOAP fault with status 500.
+    ''' An empty Body gives op Nothing.
     ''' </summary>
     Public Shared Function Soap(ByVal op As Func(Of XElement, XElement)) As Handler
         Return Function(req, body)
@@ -91,7 +93,7 @@ Public Class Server
                    Dim status As Integer = 200
                    Try
                        Dim env As XDocument = XDocument.Load(New MemoryStream(body))
-                       answer = op(env.Root.Element(SoapNs + "Body").Elements().First())
+                       answer = op(env.Root.Element(SoapNs + "Body").Elements().FirstOrDefault())
                    Catch f As Fault
                        status = 500
                        answer = New XElement(SoapNs + "Fault", New XElement("faultcode", "soap:" & f.Code), New XElement("faultstring", f.Message))
