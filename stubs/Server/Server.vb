@@ -37,7 +37,8 @@ Public Class Server
         {"/domicilioelectronico/seguridadcliente/dfeservicioconsulta.do", AddressOf Arba.Consulta},
         {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos},
         {"/wsfex/service.asmx", Soap(AddressOf Wsfex.V0)},
-        {"/wsfexv1/service.asmx", Soap(AddressOf Wsfex.V1)}
+        {"/wsfexv1/service.asmx", Soap(AddressOf Wsfex.V1)},
+        {"/wsfecred/fecredservice", Soap(AddressOf Wsfecred.Operar)}
     }
 
     Private listener As HttpListener
@@ -91,6 +92,7 @@ Public Class Server
     ''' <summary>
     ''' A SOAP 1.1 route: op gets the element inside the Body and gives the element to answer
     ''' with; a Fault it throws is answered as a SOAP fault with status 500.
+    ''' An empty Body gives op Nothing.
     ''' </summary>
     Public Shared Function Soap(ByVal op As Func(Of XElement, XElement)) As Handler
         Return Function(req, body)
@@ -98,7 +100,7 @@ Public Class Server
                    Dim status As Integer = 200
                    Try
                        Dim env As XDocument = XDocument.Load(New MemoryStream(body))
-                       answer = op(env.Root.Element(SoapNs + "Body").Elements().First())
+                       answer = op(env.Root.Element(SoapNs + "Body").Elements().FirstOrDefault())
                    Catch f As Fault
                        status = 500
                        answer = New XElement(SoapNs + "Fault", New XElement("faultcode", "soap:" & f.Code), New XElement("faultstring", f.Message))
