@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports WSBFE = DALSATRA.FE.WSBFEv1
 
 <System.Serializable()> _
 <ComClass()> _
@@ -74,10 +75,10 @@ Public Class DALSATRA_WSBFE
             nUltimo = oRta.BFEResult_LastCMP.Cbte_nro
             If nUltimo > 0 Then
                 Dim Fecha As String = oRta.BFEResult_LastCMP.Cbte_fecha
-                ' Reorders yyyyMMdd into dd/MM/yyyy. DateTime.Parse then reads it with the current
+                ' Reorders yyyyMMdd into dd/MM/yyyy and reads it in that fixed format, whatever the
                 ' culture.
                 Fecha = Fecha.Substring(6, 2) & "/" & Fecha.Substring(4, 2) & "/" & Fecha.Substring(0, 4)
-                dFecha = DateTime.Parse(Fecha)
+                dFecha = DateTime.ParseExact(Fecha, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
             End If
             Return oRta
         Catch ex As Exception

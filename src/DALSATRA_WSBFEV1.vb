@@ -430,7 +430,7 @@ Option Explicit On
     End Function
 
     Public Function Obtener_Collection_Errors(ByVal oResp As WSBFEv1.BFEResponseAuthorize) As Object
-        Dim ObjError As WSBFEv1.BFEError
+        Dim ObjError As WSBFEv1.ClsBFEErr
         Dim oColl As New Collection
         ' Returns an empty Collection when ErrCode is 0. Otherwise it returns one holding
         ' BFEErr, which must not be Nothing.
@@ -447,15 +447,15 @@ Option Explicit On
         Return FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, Nothing, 0, 0, Now)
     End Function
     ''' <summary>
-    ''' Wraps the String overload for typed callers. The strings written back must convert to
-    ''' Long and DateTime, or an InvalidCastException is raised.
+    ''' Wraps the String overload for typed callers. The ID and CAE written back must convert to
+    ''' Long, or an InvalidCastException is raised; the due date travels as yyyyMMdd text.
     ''' </summary>
     Public Function FE_Comprobantes_Anterioresx(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Long, ByRef xFCE_CAE As Long, ByRef xFCE_Venc As DateTime) As WSBFEv1.BFEGetCMPResponse
         Dim xFCE_ID2 As String = xFCE_ID
         Dim xFCE_CAE2 As String = xFCE_CAE
-        Dim xFCE_Venc2 As String = xFCE_Venc
+        Dim xFCE_Venc2 As String = xFCE_Venc.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         Dim Salida As WSBFEv1.BFEGetCMPResponse = FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, oCPBT, xFCE_ID2, xFCE_CAE2, xFCE_Venc2)
-        xFCE_Venc = xFCE_Venc2
+        xFCE_Venc = Date.ParseExact(xFCE_Venc2, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         xFCE_CAE = xFCE_CAE2
         xFCE_ID = xFCE_ID2
         Return Salida
@@ -504,7 +504,7 @@ Option Explicit On
             ' point of sale and number.
             If Not oCPBT Is Nothing Then
                 With oCPBT
-                    .Fecha_cbte = oRespuesta.BFEResultGet.Fecha_cbte_orig
+                    .Fecha_cbte = Date.ParseExact(oRespuesta.BFEResultGet.Fecha_cbte_orig, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
                     .Tipo_cbte = oRespuesta.BFEResultGet.Tipo_cbte
                     .Punto_vta = oRespuesta.BFEResultGet.Punto_vta
                     .Cbte_nro = oRespuesta.BFEResultGet.Cbte_nro

@@ -30,7 +30,9 @@ Public Class Server
     Public Shared ReadOnly Routes As New Dictionary(Of String, Handler) From {
         {"/ws/services/logincms", Soap(AddressOf Wsaa.LoginCms)},
         {"/claveciudad/webservice/loginws", Soap(AddressOf Wsaa.LoginWS_AGIP)},
-        {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)}
+        {"/sr-padron/webservices/personaservicea5", Soap(AddressOf PadronA5.GetPersona)},
+        {"/wsbfev1/service.asmx", Soap(AddressOf Wsbfe.Atender)},
+        {"/wsbfe/service.asmx", Soap(AddressOf Wsbfe.Atender)}
     }
 
     Private listener As HttpListener
