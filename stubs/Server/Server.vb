@@ -38,7 +38,9 @@ Public Class Server
         {"/transportebienes/seguridadcliente/presentarremitos.do", AddressOf Arba.PresentarRemitos},
         {"/wsfex/service.asmx", Soap(AddressOf Wsfex.V0)},
         {"/wsfexv1/service.asmx", Soap(AddressOf Wsfex.V1)},
-        {"/wsfecred/fecredservice", Soap(AddressOf Wsfecred.Operar)}
+        {"/wsfecred/fecredservice", Soap(AddressOf Wsfecred.Operar)},
+        {"/wsbfev1/service.asmx", Soap(AddressOf Wsbfe.Atender)},
+        {"/wsbfe/service.asmx", Soap(AddressOf Wsbfe.Atender)}
     }
 
     Private listener As HttpListener
