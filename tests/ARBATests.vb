@@ -5,7 +5,7 @@ Public Class ARBATests
     ''' Points the ARBA test-mode settings (the library's My.Settings) at the stand-in.
     ''' </summary>
     Public Sub New()
-        Dim s As Object = GetType(DALSATRA_FEARBA_IIBB).Assembly.GetType("DALSATRA.FE.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim s As Global.DALSATRA.FE.My.MySettings = Global.DALSATRA.FE.My.MySettings.Default
         s("DALSATRA_FE_ARBA_DescargaPadron") = Url & "DomicilioElectronico/SeguridadCliente/dfeServicioDescargaPadron.do"
         s("DALSATRA_FE_ARBA_Consulta") = Url & "DomicilioElectronico/SeguridadCliente/dfeServicioConsulta.do"
         s("DALSATRA_FE_ARBA_PresentarRemitos") = Url & "TransporteBienes/SeguridadCliente/presentarRemitos.do"

@@ -20,20 +20,6 @@ Public Class OpcionalBFE
     Public id As String = "1", Valor As String = "PRJ-2024-7"
 End Class
 
-''' <summary>
-''' DALSATRA_WSBFE has no WS_URL: Testing points it at AFIP's testing host. This sends the requests
-''' for that host's /wsbfe/ path to the stand-in, keeping the path, as a hosts entry would.
-''' </summary>
-Public Class WsbfeAlStandIn
-    Implements Net.IWebRequestCreate
-
-    Public Shared ReadOnly Registrado As Boolean = Net.WebRequest.RegisterPrefix("https://wswhomo.afip.gov.ar/wsbfe/", New WsbfeAlStandIn)
-
-    Public Function Create(ByVal uri As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
-        Return Net.WebRequest.CreateHttp(Url & uri.AbsolutePath.TrimStart("/"c))
-    End Function
-End Class
-
 Public Class WSBFETests
     Private Const Cuit As String = "20111111112"
 
@@ -144,8 +130,10 @@ Public Class WSBFETests
 
     <Fact>
     Public Sub WSBFE_authorizes_items_and_gives_the_last_number_and_its_date()
-        Assert.True(WsbfeAlStandIn.Registrado)
-        Dim b As New DALSATRA_WSBFE With {.Cuit_Emisor = Cuit, .Testing = True}
+        ' Until Testing is assigned, the proxy keeps the address of its setting, as the calling
+        ' program's config file gives it.
+        Global.DALSATRA.FE.My.MySettings.Default("DALSATRA_FE_WSBFEv1_Service") = Url & "wsbfe/service.asmx"
+        Dim b As New DALSATRA_WSBFE With {.Cuit_Emisor = Cuit}
         b.Login_Ticket = Ticket("wsbfe")
         Dim fecha As Date, n As Integer = -1
         b.FE_Ultimo_Comprobante(1, 11, fecha, n)

@@ -4,8 +4,7 @@ Public Class WSFETests
     ''' the calling program's config file would set it.
     ''' </summary>
     Private Shared Function Nuevo(ByVal url As String, ByVal dir As String) As DALSATRA_WSFE
-        Dim s As Object = GetType(DALSATRA_WSFE).Assembly.GetType("DALSATRA.FE.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        CType(s, System.Configuration.ApplicationSettingsBase)("GESFE_ar_gov_afip_wswhomo_Service") = url
+        Global.DALSATRA.FE.My.MySettings.Default("GESFE_ar_gov_afip_wswhomo_Service") = url
         Return New DALSATRA_WSFE With {.Serializar = dir, .Cuit_Emisor = "20111111112", .Login_Ticket = Ticket("wsfe")}
     End Function
 
