@@ -9,6 +9,7 @@ Public Class ExternoTests
         Next
         Dim cfg As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DALSATRA.FE.Tools.exe.config"))
         cfg.Root.Element("appSettings").Element("add").SetAttributeValue("value", Url & "wsfev1/service.asmx")
+        cfg.Descendants("value").Single().Value = Url & "TransporteBienes/SeguridadCliente/presentarRemitos.do"
         cfg.Save(Path.Combine(d, "DALSATRA.FE.Tools.exe.config"))
         Return d
     End Function
@@ -47,5 +48,28 @@ Public Class ExternoTests
         Assert.Equal(1, fe.FE_Ejecutar_Externo(99))
         fe.Path_Externo = Carpeta()
         Assert.Equal(-1, fe.FE_Ejecutar_Externo(99))
+    End Sub
+
+    <Fact>
+    Public Sub Presentar_Remito_Externo_reads_the_reply_the_tool_leaves()
+        Dim re As New DALSATRA_FERemito_Electronico With {.Path_Externo = Herramienta()}
+        Dim f As String = Path.Combine(Carpeta(), "TB_30711111113_000001_001_20240601_000009.txt")
+        File.WriteAllLines(f, {"01|30711111113",
+            "02|20240601|91R000100000009|20240601|0800|E|0|||20111111112|CLIENTE SA|0|CALLE|100|||||1900|LA PLATA|B|||30711111113|EMPRESA SA|0|CALLE|1||||||1900|LA PLATA|B|||AAA111||R|150000",
+            "03|123456|1|10|P1|PRODUCTO|UNIDADES|10", "04|1"})
+        Dim resp As String = ""
+        Dim r As DALSATRA_FERemito_Electronico_Respuesta = re.Presentar_Remito_Externo("30711111113", "cot5678", f, resp)
+        Assert.Equal("Terminó de grabar en disco", resp)
+        Assert.Same(r, re.Remito_Respuesta)
+        Assert.True(r.Comprobantes.Obtener(1).Validaciones.Obtener(1).Procesado)
+        Assert.NotEqual("", r.Comprobantes.Obtener(1).Validaciones.Obtener(1).COT)
+
+        ' Without the tool no reply file appears: an empty reply, and Remito_Respuesta stays.
+        re.Path_Externo = Carpeta()
+        resp = ""
+        Dim vacio = re.Presentar_Remito_Externo("30711111113", "cot5678", Path.Combine(Carpeta(), "otro.txt"), resp)
+        Assert.Equal(0, vacio.Comprobantes.Cantidad)
+        Assert.Equal("", resp)
+        Assert.Same(r, re.Remito_Respuesta)
     End Sub
 End Class
