@@ -14,7 +14,7 @@ Public Class PadronA5
     }
 
     Public Shared Function GetPersona(ByVal op As XElement) As XElement
-        Dim rechazo As String = Wsaa.Rechazo(Server.Texto(op, "token"), Server.Texto(op, "sign"), "ws_sr_padron_a5", Val(Server.Texto(op, "cuitRepresentada")))
+        Dim rechazo As String = Wsaa.Rechazo(Server.Texto(op, "token"), Server.Texto(op, "sign"), "ws_sr_padron_a5", Server.Numero(op, "cuitRepresentada"))
         If rechazo IsNot Nothing Then Throw New Fault("Server", rechazo)
         Dim id As String = Server.Texto(op, "idPersona")
         Dim p As String() = Personas.FirstOrDefault(Function(x) x(0) = id)

@@ -128,4 +128,22 @@ Public Class Server
         If e Is Nothing Then Return Nothing
         Return e.Elements().FirstOrDefault(Function(x) x.Name.LocalName = name)
     End Function
+
+    ''' <summary>
+    ''' The whole number in the child element named name, or 0 when it is missing or not a number.
+    ''' </summary>
+    Public Shared Function Numero(ByVal e As XElement, ByVal name As String) As Long
+        Dim n As Long = 0
+        Long.TryParse(Texto(e, name), Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture, n)
+        Return n
+    End Function
+
+    ''' <summary>
+    ''' The amount in the child element named name, or 0 when it is missing or not a number.
+    ''' </summary>
+    Public Shared Function Importe(ByVal e As XElement, ByVal name As String) As Double
+        Dim n As Double = 0
+        Double.TryParse(Texto(e, name), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, n)
+        Return n
+    End Function
 End Class

@@ -36,7 +36,7 @@ Public Class Wsbfe
         If op.Name.LocalName = "BFEDummy" Then Return Respuesta(op, E("AppServer", "OK"), E("DbServer", "OK"), E("AuthServer", "OK"))
         ' Every other operation carries the ticket in its first parameter (Auth or auth).
         Dim auth As XElement = op.Elements().FirstOrDefault()
-        Dim cuit As Long = Val(Server.Texto(auth, "Cuit"))
+        Dim cuit As Long = Server.Numero(auth, "Cuit")
         Dim rechazo As String = If(cuit = 0, "Cuit no informada", Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsbfe", cuit))
         If rechazo IsNot Nothing Then Return Respuesta(op, Err(1000, rechazo))
         Dim cmp As XElement = Server.Child(op, "Cmp")
@@ -51,7 +51,7 @@ Public Class Wsbfe
                 End SyncLock
             Case "BFEGetCMP"
                 Dim l As List(Of XElement) = Lista(cuit, Server.Texto(cmp, "Punto_vta"), Server.Texto(cmp, "Tipo_cbte"))
-                Dim n As Long = Val(Server.Texto(cmp, "Cbte_nro"))
+                Dim n As Long = Server.Numero(cmp, "Cbte_nro")
                 SyncLock Cbtes
                     If n < 1 OrElse n > l.Count Then Return Respuesta(op, Err(1050, "No existe el comprobante solicitado"))
                     Return Respuesta(op, New XElement(l(n - 1)), Err(0, "OK"))
@@ -70,18 +70,18 @@ Public Class Wsbfe
     ''' </summary>
     Private Shared Function Autorizar(ByVal op As XElement, ByVal cuit As Long, ByVal cmp As XElement) As XElement
         Dim l As List(Of XElement) = Lista(cuit, Server.Texto(cmp, "Punto_vta"), Server.Texto(cmp, "Tipo_cbte"))
-        Dim otros As Double = Imp(cmp, "Imp_perc") + Imp(cmp, "Imp_iibb") + Imp(cmp, "Imp_perc_mun") + Imp(cmp, "Imp_internos")
-        Dim suma As Double = Imp(cmp, "Imp_tot_conc") + Imp(cmp, "Imp_neto") + Imp(cmp, "Impto_liq") + Imp(cmp, "Impto_liq_rni") + Imp(cmp, "Imp_op_ex") + otros
+        Dim otros As Double = Server.Importe(cmp, "Imp_perc") + Server.Importe(cmp, "Imp_iibb") + Server.Importe(cmp, "Imp_perc_mun") + Server.Importe(cmp, "Imp_internos")
+        Dim suma As Double = Server.Importe(cmp, "Imp_tot_conc") + Server.Importe(cmp, "Imp_neto") + Server.Importe(cmp, "Impto_liq") + Server.Importe(cmp, "Impto_liq_rni") + Server.Importe(cmp, "Imp_op_ex") + otros
         Dim items As IEnumerable(Of XElement) = If(Server.Child(cmp, "Items")?.Elements(), Enumerable.Empty(Of XElement)())
-        Dim total As Double = Imp(cmp, "Imp_total")
-        If Math.Abs(total - suma) > 0.01 OrElse Math.Abs(total - otros - items.Sum(Function(i) Imp(i, "Imp_total"))) > 0.01 Then
+        Dim total As Double = Server.Importe(cmp, "Imp_total")
+        If Math.Abs(total - suma) > 0.01 OrElse Math.Abs(total - otros - items.Sum(Function(i) Server.Importe(i, "Imp_total"))) > 0.01 Then
             Return Respuesta(op, Err(1020, "Imp_total no coincide con la suma de los importes ni de los items"))
         End If
         Dim hoy As String = DateTime.Today.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         Dim venc As String = DateTime.Today.AddDays(10).ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         Dim r As XElement
         SyncLock Cbtes
-            If Val(Server.Texto(cmp, "Cbte_nro")) <> l.Count + 1 Then Return Respuesta(op, Err(1015, "Cbte_nro debe ser " & (l.Count + 1)))
+            If Server.Numero(cmp, "Cbte_nro") <> l.Count + 1 Then Return Respuesta(op, Err(1015, "Cbte_nro debe ser " & (l.Count + 1)))
             lCae += 1
             r = New XElement(Ns + "BFEResultGet", Copia(cmp, "Id"), E("Cuit", cuit),
                 Copia(cmp, "Tipo_doc", "Nro_doc", "Tipo_cbte", "Punto_vta", "Cbte_nro", "Imp_total", "Imp_tot_conc", "Imp_neto", "Impto_liq", "Impto_liq_rni",
@@ -122,9 +122,5 @@ Public Class Wsbfe
     ''' </summary>
     Private Shared Function Copia(ByVal e As XElement, ByVal ParamArray names As String()) As IEnumerable(Of XElement)
         Return names.Select(Function(n) Server.Child(e, n)).Where(Function(c) c IsNot Nothing).Select(Function(c) New XElement(Ns + c.Name.LocalName, c.Nodes())).ToList()
-    End Function
-
-    Private Shared Function Imp(ByVal e As XElement, ByVal name As String) As Double
-        Return Val(Server.Texto(e, name))
     End Function
 End Class

@@ -27,10 +27,10 @@ Public Class Wsfe
         Dim auth As XElement = Server.Child(op, "argAuth")
         Dim cmp As XElement = Server.Child(op, "argTCMP")
         Dim res As New XElement(Ns + "FERecuperaLastCMPRequestResult")
-        Dim rechazo As String = Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsfe", Numero(auth, "cuit"))
+        Dim rechazo As String = Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsfe", Server.Numero(auth, "cuit"))
         If rechazo Is Nothing Then
             SyncLock Ultimos
-                res.Add(New XElement(Ns + "cbte_nro", Ultimo(Clave(Numero(auth, "cuit"), Numero(cmp, "PtoVta"), Numero(cmp, "TipoCbte")))))
+                res.Add(New XElement(Ns + "cbte_nro", Ultimo(Clave(Server.Numero(auth, "cuit"), Server.Numero(cmp, "PtoVta"), Server.Numero(cmp, "TipoCbte")))))
             End SyncLock
         End If
         res.Add([Error](rechazo))
@@ -44,7 +44,7 @@ Public Class Wsfe
     Public Shared Function FEAutRequest(ByVal op As XElement) As XElement
         Dim auth As XElement = Server.Child(op, "argAuth")
         Dim fer As XElement = Server.Child(op, "Fer")
-        Dim cuit As Long = Numero(auth, "cuit")
+        Dim cuit As Long = Server.Numero(auth, "cuit")
         Dim res As New XElement(Ns + "FEAutRequestResult")
         Dim rechazo As String = Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsfe", cuit)
         If rechazo Is Nothing Then
@@ -55,13 +55,13 @@ Public Class Wsfe
                 Dim motivo As String = Nothing
                 Dim cae As String = ""
                 Dim vto As String = ""
-                Dim desde As Long = Numero(d, "cbt_desde"), hasta As Long = Numero(d, "cbt_hasta")
-                Dim suma As Double = Importe(d, "imp_tot_conc") + Importe(d, "imp_neto") + Importe(d, "impto_liq") + Importe(d, "impto_liq_rni") + Importe(d, "imp_op_ex")
+                Dim desde As Long = Server.Numero(d, "cbt_desde"), hasta As Long = Server.Numero(d, "cbt_hasta")
+                Dim suma As Double = Server.Importe(d, "imp_tot_conc") + Server.Importe(d, "imp_neto") + Server.Importe(d, "impto_liq") + Server.Importe(d, "impto_liq_rni") + Server.Importe(d, "imp_op_ex")
                 SyncLock Ultimos
-                    Dim k As String = Clave(cuit, Numero(d, "punto_vta"), Numero(d, "tipo_cbte"))
+                    Dim k As String = Clave(cuit, Server.Numero(d, "punto_vta"), Server.Numero(d, "tipo_cbte"))
                     If desde <> Ultimo(k) + 1 OrElse hasta < desde Then
                         motivo = "El numero desde debe ser " & (Ultimo(k) + 1) & " y el hasta no menor"
-                    ElseIf Math.Abs(Importe(d, "imp_total") - suma) > 0.005 Then
+                    ElseIf Math.Abs(Server.Importe(d, "imp_total") - suma) > 0.005 Then
                         motivo = "imp_total no es la suma de imp_tot_conc, imp_neto, impto_liq, impto_liq_rni e imp_op_ex (" & suma.ToString(CultureInfo.InvariantCulture) & ")"
                     Else
                         Ultimos(k) = hasta
@@ -87,7 +87,7 @@ Public Class Wsfe
             Next
             Dim cab As XElement = Server.Child(fer, "Fecr")
             res.Add(New XElement(Ns + "FecResp",
-                New XElement(Ns + "id", Numero(cab, "id")), New XElement(Ns + "cuit", cuit),
+                New XElement(Ns + "id", Server.Numero(cab, "id")), New XElement(Ns + "cuit", cuit),
                 New XElement(Ns + "fecha_cae", DateTime.Now.ToString("yyyyMMdd", CultureInfo.InvariantCulture)),
                 New XElement(Ns + "cantidadreg", detalles.Count),
                 New XElement(Ns + "resultado", If(aprobados = detalles.Count, "A", If(aprobados = 0, "R", "P"))),
@@ -113,15 +113,5 @@ Public Class Wsfe
 
     Private Shared Function Clave(ByVal cuit As Long, ByVal pto As Long, ByVal tipo As Long) As String
         Return cuit & "|" & pto & "|" & tipo
-    End Function
-
-    Private Shared Function Numero(ByVal e As XElement, ByVal name As String) As Long
-        Dim t As String = Server.Texto(e, name)
-        Return If(t = "", 0, Long.Parse(t, CultureInfo.InvariantCulture))
-    End Function
-
-    Private Shared Function Importe(ByVal e As XElement, ByVal name As String) As Double
-        Dim t As String = Server.Texto(e, name)
-        Return If(t = "", 0, Double.Parse(t, CultureInfo.InvariantCulture))
     End Function
 End Class

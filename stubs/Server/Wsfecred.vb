@@ -93,7 +93,7 @@ Public Class Wsfecred
         Dim cuit As Long
         Dim err As XElement = Autorizar(op, cuit)
         If err IsNot Nothing Then ret.Add(New XElement("resultado", "R"), err) : Return ret
-        Dim cod As Long = Val(Server.Texto(Server.Child(op, "idCtaCte"), "codCtaCte"))
+        Dim cod As Long = Server.Numero(Server.Child(op, "idCtaCte"), "codCtaCte")
         Dim saldo As Decimal
         Decimal.TryParse(Server.Texto(op, "saldoAceptado"), NumberStyles.Number, CultureInfo.InvariantCulture, saldo)
         Dim motivo As String = Nothing
@@ -120,7 +120,7 @@ Public Class Wsfecred
     ''' </summary>
     Private Shared Function Autorizar(ByVal op As XElement, ByRef cuit As Long) As XElement
         Dim auth As XElement = Server.Child(op, "authRequest")
-        cuit = CLng(Val(Server.Texto(auth, "cuitRepresentada")))
+        cuit = Server.Numero(auth, "cuitRepresentada")
         Dim motivo As String = Wsaa.Rechazo(Server.Texto(auth, "token"), Server.Texto(auth, "sign"), "wsfecred", If(cuit = 0, -1, cuit))
         Return If(motivo Is Nothing, Nothing, Errores(600, motivo))
     End Function

@@ -63,28 +63,28 @@ Public Class Wsfev1
         If malo IsNot Nothing Then Return Respuesta(op, malo)
         Dim cab As XElement = Server.Child(Server.Child(op, "FeCAEReq"), "FeCabReq")
         Dim dets As XElement() = Server.Child(Server.Child(op, "FeCAEReq"), "FeDetReq").Elements().ToArray()
-        Dim ptoVta As Integer = Entero(cab, "PtoVta"), tipo As Integer = Entero(cab, "CbteTipo")
+        Dim ptoVta As Integer = Server.Numero(cab, "PtoVta"), tipo As Integer = Server.Numero(cab, "CbteTipo")
         If Not Filas(TiposCbte).Any(Function(t) t.Attribute("Id").Value = tipo.ToString()) Then
             Return Respuesta(op, Errores(10007, "El campo CbteTipo es invalido."))
         End If
-        If Entero(cab, "CantReg") <> dets.Length Then Return Respuesta(op, Errores(10001, "CantReg no coincide con la cantidad de comprobantes informados."))
+        If Server.Numero(cab, "CantReg") <> dets.Length Then Return Respuesta(op, Errores(10001, "CantReg no coincide con la cantidad de comprobantes informados."))
         Dim proceso As String = Now.ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture)
         Dim resps As New List(Of XElement)
         Dim aprobados As Integer = 0
         SyncLock Ultimos
             For Each d As XElement In dets
-                Dim nro As Long = Entero(d, "CbteDesde")
+                Dim nro As Long = Server.Numero(d, "CbteDesde")
                 Dim rechazos As New List(Of XElement)
-                If nro <> Ultimo(cuit, ptoVta, tipo) + 1 OrElse Entero(d, "CbteHasta") <> nro Then
+                If nro <> Ultimo(cuit, ptoVta, tipo) + 1 OrElse Server.Numero(d, "CbteHasta") <> nro Then
                     rechazos.Add(Obs(10016, "El numero o fecha del comprobante no se corresponde con el proximo a autorizar. Consultar metodo FECompUltimoAutorizado."))
                 End If
-                If Math.Abs(Importe(d, "ImpTotal") - Importe(d, "ImpTotConc") - Importe(d, "ImpNeto") - Importe(d, "ImpOpEx") - Importe(d, "ImpIVA") - Importe(d, "ImpTrib")) > 0.005 Then
+                If Math.Abs(Server.Importe(d, "ImpTotal") - Server.Importe(d, "ImpTotConc") - Server.Importe(d, "ImpNeto") - Server.Importe(d, "ImpOpEx") - Server.Importe(d, "ImpIVA") - Server.Importe(d, "ImpTrib")) > 0.005 Then
                     rechazos.Add(Obs(10048, "El campo 'Importe Total' ImpTotal, debe ser igual a la suma de ImpTotConc + ImpNeto + ImpOpEx + ImpTrib + ImpIVA."))
                 End If
-                If Math.Abs(Suma(d, "Iva") - Importe(d, "ImpIVA")) > 0.005 Then
+                If Math.Abs(Suma(d, "Iva") - Server.Importe(d, "ImpIVA")) > 0.005 Then
                     rechazos.Add(Obs(10051, "La suma de los campos Importe en AlicIva debe ser igual al valor ingresado en ImpIVA."))
                 End If
-                If Math.Abs(Suma(d, "Tributos") - Importe(d, "ImpTrib")) > 0.005 Then
+                If Math.Abs(Suma(d, "Tributos") - Server.Importe(d, "ImpTrib")) > 0.005 Then
                     rechazos.Add(Obs(10057, "La suma de los campos Importe en Tributo debe ser igual al valor ingresado en ImpTrib."))
                 End If
                 Dim r As New XElement(Ns + "FECAEDetResponse")
@@ -117,8 +117,8 @@ Public Class Wsfev1
         Dim malo As XElement = Autenticar(op, cuit)
         If malo IsNot Nothing Then Return Respuesta(op, malo)
         SyncLock Ultimos
-            Return Respuesta(op, New XElement(Ns + "PtoVta", Entero(op, "PtoVta")), New XElement(Ns + "CbteTipo", Entero(op, "CbteTipo")),
-                New XElement(Ns + "CbteNro", Ultimo(cuit, Entero(op, "PtoVta"), Entero(op, "CbteTipo"))))
+            Return Respuesta(op, New XElement(Ns + "PtoVta", Server.Numero(op, "PtoVta")), New XElement(Ns + "CbteTipo", Server.Numero(op, "CbteTipo")),
+                New XElement(Ns + "CbteNro", Ultimo(cuit, Server.Numero(op, "PtoVta"), Server.Numero(op, "CbteTipo"))))
         End SyncLock
     End Function
 
@@ -129,14 +129,14 @@ Public Class Wsfev1
         Dim req As XElement = Server.Child(op, "FeCompConsReq")
         Dim a As Autorizado = Nothing
         SyncLock Ultimos
-            If Not Autorizados.TryGetValue(Clave(cuit, Entero(req, "PtoVta"), Entero(req, "CbteTipo")) & "|" & Entero(req, "CbteNro"), a) Then
+            If Not Autorizados.TryGetValue(Clave(cuit, Server.Numero(req, "PtoVta"), Server.Numero(req, "CbteTipo")) & "|" & Server.Numero(req, "CbteNro"), a) Then
                 Return Respuesta(op, Errores(602, "No existen datos en nuestros registros para los parametros ingresados."))
             End If
         End SyncLock
         Return Respuesta(op, New XElement(Ns + "ResultGet", a.Detalle.Elements(),
             New XElement(Ns + "Resultado", "A"), New XElement(Ns + "CodAutorizacion", a.CAE), New XElement(Ns + "EmisionTipo", "CAE"),
             New XElement(Ns + "FchVto", a.Vto), New XElement(Ns + "FchProceso", a.Proceso),
-            New XElement(Ns + "PtoVta", Entero(req, "PtoVta")), New XElement(Ns + "CbteTipo", Entero(req, "CbteTipo"))))
+            New XElement(Ns + "PtoVta", Server.Numero(req, "PtoVta")), New XElement(Ns + "CbteTipo", Server.Numero(req, "CbteTipo"))))
     End Function
 
     ''' <summary>
@@ -229,7 +229,7 @@ Public Class Wsfev1
     ''' </summary>
     Private Shared Function Autenticar(ByVal op As XElement, ByRef cuit As Long) As XElement
         Dim auth As XElement = Server.Child(op, "Auth")
-        Long.TryParse(Server.Texto(auth, "Cuit"), cuit)
+        cuit = Server.Numero(auth, "Cuit")
         Dim motivo As String = Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsfe", If(cuit = 0, -1, cuit))
         Return If(motivo Is Nothing, Nothing, Errores(600, motivo))
     End Function
@@ -270,24 +270,14 @@ Public Class Wsfev1
         Return cuit & "|" & ptoVta & "|" & tipo
     End Function
 
-    Private Shared Function Entero(ByVal e As XElement, ByVal name As String) As Long
-        Dim n As Long = 0
-        Long.TryParse(Server.Texto(e, name), n)
-        Return n
-    End Function
 
-    Private Shared Function Importe(ByVal e As XElement, ByVal name As String) As Double
-        Dim n As Double = 0
-        Double.TryParse(Server.Texto(e, name), NumberStyles.Float, CultureInfo.InvariantCulture, n)
-        Return n
-    End Function
 
     ''' <summary>
     ''' The sum of the Importe of the entries in the list element name (Iva or Tributos).
     ''' </summary>
     Private Shared Function Suma(ByVal d As XElement, ByVal name As String) As Double
         Dim l As XElement = Server.Child(d, name)
-        Return If(l Is Nothing, 0, l.Elements().Sum(Function(x) Importe(x, "Importe")))
+        Return If(l Is Nothing, 0, l.Elements().Sum(Function(x) Server.Importe(x, "Importe")))
     End Function
 
     Private Shared Function Fecha(ByVal d As Date) As String

@@ -59,7 +59,7 @@ Public Class Wsfex
                     Return New XElement(ns + "FEXDummyResponse", result)
                 Case "FEXGetLast_CMP"
                     Dim auth As XElement = Server.Child(op, "Auth")
-                    Dim lista As List(Of Emitido) = Vouchers(Cuit(auth), Num(auth, "Pto_venta"), Tipo(auth))
+                    Dim lista As List(Of Emitido) = Vouchers(Cuit(auth), Server.Numero(auth, "Pto_venta"), Tipo(auth))
                     SyncLock Emitidos
                         result.Add(New XElement(ns + "FEXResult_LastCMP", New XElement(ns + "Cbte_nro", lista.Count),
                                                 New XElement(ns + "Cbte_fecha", If(lista.Count = 0, "", Server.Texto(lista.Last().Cmp, "Fecha_cbte")))))
@@ -68,8 +68,8 @@ Public Class Wsfex
                     result.Add(Autorizar(Cuit(Server.Child(op, "Auth")), Server.Child(op, "Cmp"), ns, v1))
                 Case "FEXGetCMP"
                     Dim cmp As XElement = Server.Child(op, "Cmp")
-                    Dim lista As List(Of Emitido) = Vouchers(Cuit(Server.Child(op, "Auth")), Num(cmp, "Punto_vta"), Tipo(cmp))
-                    Dim nro As Long = Num(cmp, "Cbte_nro")
+                    Dim lista As List(Of Emitido) = Vouchers(Cuit(Server.Child(op, "Auth")), Server.Numero(cmp, "Punto_vta"), Tipo(cmp))
+                    Dim nro As Long = Server.Numero(cmp, "Cbte_nro")
                     Dim e As Emitido
                     SyncLock Emitidos
                         If nro < 1 OrElse nro > lista.Count Then Throw New FexError(1100, "No existe el comprobante " & nro)
@@ -117,13 +117,13 @@ Public Class Wsfex
     ''' Checks the voucher, numbers it and gives it a CAE: the FEXResultAuth element.
     ''' </summary>
     Private Shared Function Autorizar(ByVal cuit As Long, ByVal cmp As XElement, ByVal ns As XNamespace, ByVal v1 As Boolean) As XElement
-        Dim pto As Integer = CInt(Num(cmp, "Punto_vta"))
+        Dim pto As Integer = CInt(Server.Numero(cmp, "Punto_vta"))
         Dim nTipo As Integer = Tipo(cmp)
         If Not PtosVenta.Any(Function(p) CInt(p(0)) = pto AndAlso CStr(p(1)) = "N") Then Throw New FexError(1010, "Punto de venta " & pto & " no habilitado para comprobantes de exportacion")
         If Not TiposCbte.ContainsKey(nTipo) Then Throw New FexError(1020, "Tipo de comprobante invalido: " & nTipo)
         Dim fecha As Date
         If Not Date.TryParseExact(Server.Texto(cmp, "Fecha_cbte"), "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None, fecha) Then Throw New FexError(1040, "Fecha_cbte invalida")
-        If Not Paises.ContainsKey(CInt(Num(cmp, "Dst_cmp"))) Then Throw New FexError(1080, "Pais de destino inexistente: " & Num(cmp, "Dst_cmp"))
+        If Not Paises.ContainsKey(CInt(Server.Numero(cmp, "Dst_cmp"))) Then Throw New FexError(1080, "Pais de destino inexistente: " & Server.Numero(cmp, "Dst_cmp"))
 
         Dim items As XElement() = Hijos(cmp, "Items")
         If items.Length = 0 Then Throw New FexError(1050, "Debe informar al menos un item")
@@ -133,7 +133,7 @@ Public Class Wsfex
         ' 2 and 4, send Permiso_existente empty.
         Dim permisos As XElement() = Hijos(cmp, "Permisos")
         Dim existente As String = Server.Texto(cmp, "Permiso_existente")
-        Dim expo As Long = Num(cmp, "Tipo_expo")
+        Dim expo As Long = Server.Numero(cmp, "Tipo_expo")
         If nTipo <> 19 OrElse expo = 2 OrElse expo = 4 Then
             If existente <> "" Then Throw New FexError(1061, "Permiso_existente debe ser vacio para este comprobante")
         ElseIf existente <> "S" AndAlso existente <> "N" Then
@@ -146,14 +146,14 @@ Public Class Wsfex
         Dim e As New Emitido With {.Cmp = cmp, .Venc = fecha.AddDays(10).ToString("yyyyMMdd", CultureInfo.InvariantCulture)}
         Dim lista As List(Of Emitido) = Vouchers(cuit, pto, nTipo)
         SyncLock Emitidos
-            If Num(cmp, "Cbte_nro") <> lista.Count + 1 Then Throw New FexError(1030, "El numero de comprobante debe ser " & (lista.Count + 1))
+            If Server.Numero(cmp, "Cbte_nro") <> lista.Count + 1 Then Throw New FexError(1030, "El numero de comprobante debe ser " & (lista.Count + 1))
             UltimoCae += 1
             e.Cae = UltimoCae.ToString()
             lista.Add(e)
         End SyncLock
         Return New XElement(ns + "FEXResultAuth",
-            New XElement(ns + "Id", Num(cmp, "Id")), New XElement(ns + "Cuit", cuit), New XElement(ns + If(v1, "Cbte_tipo", "Tipo_cbte"), nTipo),
-            New XElement(ns + "Punto_vta", pto), New XElement(ns + "Cbte_nro", Num(cmp, "Cbte_nro")), New XElement(ns + "Cae", e.Cae),
+            New XElement(ns + "Id", Server.Numero(cmp, "Id")), New XElement(ns + "Cuit", cuit), New XElement(ns + If(v1, "Cbte_tipo", "Tipo_cbte"), nTipo),
+            New XElement(ns + "Punto_vta", pto), New XElement(ns + "Cbte_nro", Server.Numero(cmp, "Cbte_nro")), New XElement(ns + "Cae", e.Cae),
             New XElement(ns + "Fch_venc_Cae", e.Venc), New XElement(ns + "Fch_cbte", Server.Texto(cmp, "Fecha_cbte")),
             New XElement(ns + "Resultado", "A"), New XElement(ns + "Reproceso", "N"), New XElement(ns + "Motivos_Obs", ""))
     End Function
@@ -162,7 +162,7 @@ Public Class Wsfex
     ''' The CUIT of the auth element, once its ticket is checked for "wsfex" and that CUIT.
     ''' </summary>
     Private Shared Function Cuit(ByVal auth As XElement) As Long
-        Dim c As Long = Num(auth, "Cuit")
+        Dim c As Long = Server.Numero(auth, "Cuit")
         If c <= 0 Then Throw New FexError(1000, "Cuit invalida")
         Dim motivo As String = Wsaa.Rechazo(Server.Texto(auth, "Token"), Server.Texto(auth, "Sign"), "wsfex", c)
         If motivo IsNot Nothing Then Throw New FexError(1000, motivo)
@@ -191,7 +191,7 @@ Public Class Wsfex
     ''' </summary>
     Private Shared Function Tipo(ByVal e As XElement) As Integer
         For Each n As String In {"Tipo_cbte", "Cbte_Tipo", "Cbte_tipo"}
-            If Server.Child(e, n) IsNot Nothing Then Return CInt(Num(e, n))
+            If Server.Child(e, n) IsNot Nothing Then Return CInt(Server.Numero(e, n))
         Next
         Return 0
     End Function
@@ -201,11 +201,6 @@ Public Class Wsfex
         Return If(c Is Nothing, New XElement() {}, c.Elements().ToArray())
     End Function
 
-    Private Shared Function Num(ByVal e As XElement, ByVal name As String) As Long
-        Dim n As Long
-        Long.TryParse(Server.Texto(e, name), n)
-        Return n
-    End Function
 
     Private Shared Function Dec(ByVal e As XElement, ByVal name As String) As Decimal
         Dim d As Decimal
