@@ -224,6 +224,7 @@ Public Class FE_Login_AGIP
         ' The bar runs from 1 to 5 and is advanced once per stage.
         lcPB.ProgressBar1.Minimum = 1
         lcPB.ProgressBar1.Maximum = 5
+        lcPB.ProgressBar1.Value = lcPB.ProgressBar1.Minimum
         ' Checked before any store or network access.
         If Not File.Exists(Certificado) Then
             oError = New DALSATRA_FELogin_Error(DALSATRA_FELogin_Error_Codes.GESFE_Err_Certificado_NoExistente)

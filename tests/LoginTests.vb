@@ -40,6 +40,11 @@ Public Class LoginTests
         Dim again As New FE_Login_AGIP With {.Certificado_Password = "clave", .FE_Registro = reg, .Verbose = False, .IDServicio = "Cot"}
         again.URLWSAA = "http://127.0.0.1:1/claveciudad/webservice/LoginWS"
         Assert.Equal(ta.Token, again.Obtener_TA(Pfx).Token)
+
+        ' Without a store every call asks the service, and a third call on one object still gets a ticket.
+        login.FE_Registro = Nothing
+        login.Obtener_TA()
+        Assert.NotNull(login.Obtener_TA().Token)
     End Sub
 
     <Fact>
