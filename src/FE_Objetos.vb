@@ -429,8 +429,8 @@ Public Class DALSATRA_FEARBA_IIBB_Pedido
             If True Then
                 Dim directorio As String = Path.GetDirectoryName(xArchivo)
                 ' The hash is appended to the name without its extension, in the same
-                ' directory. "d:\temp\dfeServicioConsulta_" becomes
-                ' "d:\temp\dfeServicioConsulta_<hash>.xml".
+                ' directory. "<temp>\dfeServicioConsulta_" becomes
+                ' "<temp>\dfeServicioConsulta_<hash>.xml".
                 xArch2 = Path.ChangeExtension(Path.GetFileNameWithoutExtension(xArchivo) + myMd5Hash, "xml")
                 xArch2 = Path.Combine(directorio, xArch2)
                 ' An identical request produces the same hash and name, so any existing target
@@ -509,7 +509,7 @@ End Class
                                      , xFechaDesde As Date _
                                      , xFechaHasta As Date) As DALSATRA_FEARBA_IIBB_Respuesta
         Dim xRespuesta As New DALSATRA_FEARBA_IIBB_Respuesta
-        Dim xPath As String = "d:\temp\dfeServicioDescargaPadron_"
+        Dim xPath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, "dfeServicioDescargaPadron_")
         Dim xSol As New Procesos.tParam
         Dim xPass1 As New Procesos.tParam
         Dim xFile As New Procesos.tParam
@@ -570,7 +570,7 @@ End Class
                                     , ByVal xFechaHasta As Date _
                                     , ByVal xCuit As String) As DALSATRA_FEARBA_IIBB_Respuesta
         Dim xRespuesta As New DALSATRA_FEARBA_IIBB_Respuesta
-        Dim xPath As String = "d:\temp\dfeServicioConsulta_"
+        Dim xPath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, "dfeServicioConsulta_")
         Dim xSol As New Procesos.tParam
         Dim xPass1 As New Procesos.tParam
         Dim xFile As New Procesos.tParam

@@ -11,22 +11,8 @@ Public Class ARBATests
         s("DALSATRA_FE_ARBA_PresentarRemitos") = Url & "TransporteBienes/SeguridadCliente/presentarRemitos.do"
     End Sub
 
-    Private Declare Function symlink Lib "libc" (ByVal target As String, ByVal linkpath As String) As Integer
-
-    ''' <summary>
-    ''' The library writes its IIBB request to d:\temp\nombre, hashes it and renames it. Under
-    ''' MONO_IOMAP=all, Mono writes and reads that path as d:/temp/nombre below the current folder,
-    ''' but File.Move looks for the literal name, backslashes and all: a symbolic link under that
-    ''' name lets it find the same file (the link goes away with the rename).
-    ''' </summary>
-    Private Shared Sub Solicitud(ByVal nombre As String)
-        Directory.CreateDirectory("d:/temp")
-        If Path.DirectorySeparatorChar = "/"c Then symlink(Path.GetFullPath("d:/temp/" & nombre), "d:\temp\" & nombre)
-    End Sub
-
     <Fact>
     Public Sub Descargar_Padron_downloads_the_padron_for_the_dates()
-        Solicitud("dfeServicioDescargaPadron_")
         Dim r As DALSATRA_FEARBA_IIBB_Respuesta = New DALSATRA_FEARBA_IIBB().Descargar_Padron("20111111112", "arba1234", #6/1/2024#, #6/30/2024#)
         Dim m As Match = Regex.Match(r.Texto, "^Descargado: (.+)\r\nTamano: (.*)$")
         Assert.True(m.Success, r.Texto)
@@ -39,7 +25,6 @@ Public Class ARBATests
     <Fact>
     Public Sub Descargar_CUIT_reads_alicuotas_unknown_cuits_and_errors()
         Dim iibb As New DALSATRA_FEARBA_IIBB
-        Solicitud("dfeServicioConsulta_")
         Dim r As DALSATRA_FEARBA_IIBB_Respuesta = iibb.Descargar_CUIT("20111111112", "arba1234", #6/1/2024#, #6/30/2024#, "30711111113")
         Dim c As DALSATRA_FERE_Comprobante = r.Comprobantes.Obtener(1)
         Assert.Equal("20111111112", c.CuitEmpresa)
@@ -50,12 +35,10 @@ Public Class ARBATests
         Assert.Contains("<alicuotaPercepcion>3.00</alicuotaPercepcion>", r.Texto)
         Assert.Equal(0, r.Errores.Cantidad)
 
-        Solicitud("dfeServicioConsulta_")
         Dim v As DALSATRA_FERE_Remito = iibb.Descargar_CUIT("20111111112", "arba1234", #6/1/2024#, #6/30/2024#, "20999999990").Comprobantes.Obtener(1).Validaciones.Obtener(1)
         Assert.False(v.Procesado)
         Assert.Equal(10, v.Errores.Obtener(1).Codigo)
 
-        Solicitud("dfeServicioConsulta_")
         r = iibb.Descargar_CUIT("20111111112", "mala", #6/1/2024#, #6/30/2024#, "30711111113")
         Assert.Equal(0, r.Comprobantes.Cantidad)
         Assert.Equal("SEGURIDAD", r.Errores.Obtener(1).Tipo)
