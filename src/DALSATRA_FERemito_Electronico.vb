@@ -21,6 +21,14 @@ Public Class DALSATRA_FERemito_Electronico
     ''' Late-bound; registration is skipped while this is Nothing.
     ''' </summary>
     Private lFE_Registro As Object
+    Public Property FE_Registro() As Object
+        Get
+            Return lFE_Registro
+        End Get
+        Set(ByVal Value As Object)
+            lFE_Registro = Value
+        End Set
+    End Property
     Private lRemito_Respuesta As DALSATRA_FERemito_Electronico_Respuesta
     Public ReadOnly Property Remito_Respuesta() As DALSATRA_FERemito_Electronico_Respuesta
         Get

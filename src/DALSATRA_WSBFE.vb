@@ -1,5 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports WSBFE = DALSATRA.FE.WSBFEv1
 
 <System.Serializable()> _
 <ComClass()> _

@@ -81,12 +81,15 @@ Public Class ARBATests
             "<remito><numeroUnico>1</numeroUnico><procesado>NO</procesado><errores><error><codigo>5</codigo><descripcion>uno</descripcion></error>" &
             "<error><codigo>6</codigo><descripcion>dos</descripcion></error></errores></remito></validacionesRemitos></TBCOMPROBANTE>"
         Dim resp As String = xml
-        Dim re As New DALSATRA_FERemito_Electronico
+        Dim reg As New Registro
+        Dim re As New DALSATRA_FERemito_Electronico With {.FE_Registro = reg}
         Dim c As DALSATRA_FERE_Comprobante = re.Presentar_Remito("u", "p", f, resp).Comprobantes.Obtener(1)
         Assert.Equal("Terminó de grabar en disco", resp)
         Assert.Equal(xml, File.ReadAllText(re.Get_RespuestaFile(f)))
         Assert.Equal("77", c.NumeroComprobante)
         Assert.Equal("dos", c.Validaciones.Obtener(1).Errores.Obtener(2).Descripcion)
+        re.Salida_Serializar(xml, "Respuesta")
+        Assert.Equal(New Object() {"", "Respuesta", xml}, reg.Registros.Single())
 
         resp = "<TBCOMPROBANTE><cuitEmpresa>"
         Dim e = Assert.Throws(Of System.Xml.XmlException)(Function() re.Presentar_Remito("u", "p", f, resp))
