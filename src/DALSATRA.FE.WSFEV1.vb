@@ -285,9 +285,7 @@ Partial Public Class DALSATRA_WSFEV1
 #Region "Metodos de Servicio"
     Public Function FE_Ejecutar_Externo(ByVal xNRO As Object) As Int32
         Dim exe As String = Path.Combine(Path_Externo, "DALSATRA.FE.Tools.exe")
-        ' Only the Serializar path is quoted. A Serializar_Head containing spaces would split into
-        ' separate arguments.
-        Dim param As String = " /Logging " + Logging.ToString + " /Head " + Serializar_Head + " /Num " + xNRO.ToString + " /Procesar /Path " + Chr(34) + Serializar + Chr(34)
+        Dim param As String = " /Logging " + Logging.ToString + " /Head " + Procesos.Argumento(Serializar_Head) + " /Num " + xNRO.ToString + " /Procesar /Path " + Procesos.Argumento(Serializar)
 
         Dim startInfo As ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(exe, param)
         startInfo.UseShellExecute = False
@@ -306,12 +304,16 @@ Partial Public Class DALSATRA_WSFEV1
         Try
             Dim x As Process = Process.Start(startInfo)
             FE_Ejecutar_Externo = x.Id
+            ' Both streams are drained, so the tool never blocks on a full pipe.
+            x.BeginOutputReadLine()
+            x.BeginErrorReadLine()
             ' This blocks the caller until the tool exits; there is no timeout.
             x.WaitForExit()
             If x.HasExited Then
                 xSalida = x.ExitCode
                 Guardar_Log("ExitCode: " + x.ExitCode.ToString)
             End If
+            x.Close()
         Catch ex As Exception
             Guardar_Log("Error: " + ex.Message)
         End Try
@@ -334,10 +336,10 @@ Partial Public Class DALSATRA_WSFEV1
         ' tool works from those files. If Serializar is empty, no files exist, no response file
         ' appears, and this returns Nothing.
         FE_Procesar_CPBT_Serializado(oCPBT, True)
-        FE_Ejecutar_Externo(oCPBT.Cbte_nro)
 
-        ' If the tool left no response file, the result is Nothing rather than an error.
-        If File.Exists(sProceso) Then
+        ' If the tool failed or left no response file, the result is Nothing rather than an error,
+        ' and a response file left by an earlier run is not read.
+        If FE_Ejecutar_Externo(oCPBT.Cbte_nro) = 0 AndAlso File.Exists(sProceso) Then
 
             oRESP = CType(oFESerializacion.Obtener_Objeto_Archivo(sProceso, GetType(DALSATRA.FE.WSFEv1.FECAEResponse)), DALSATRA.FE.WSFEv1.FECAEResponse)
             Try

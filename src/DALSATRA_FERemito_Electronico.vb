@@ -42,18 +42,17 @@ Public Class DALSATRA_FERemito_Electronico
         Return Me.Presentar_Remito(xUsuario, xPass, xArchivo, "")
     End Function
     ''' <summary>
-    ''' Runs the tool, then parses the reply file it should leave next to xArchivo. If that file is
-    ''' absent, an empty reply is returned, and both xRespuesta and Remito_Respuesta are left
-    ''' untouched.
+    ''' Runs the tool, then parses the reply file it should leave next to xArchivo. If the tool
+    ''' fails or that file is absent, an empty reply is returned, and both xRespuesta and
+    ''' Remito_Respuesta are left untouched.
     ''' </summary>
     Public Function Presentar_Remito_Externo(xUsuario As String, xPass As String, xArchivo As String, ByRef xRespuesta As String) As DALSATRA_FERemito_Electronico_Respuesta
         Dim lSer As New FE_Serializaciones
         Dim lRet As New DALSATRA_FERemito_Electronico_Respuesta
-        ' Computed before the tool runs, so a reply file left by an earlier run at this path would
-        ' also be read.
+        ' Read only when the tool succeeded, so a reply file left by an earlier run at this path is
+        ' not taken for this one.
         Dim lRespuesta_File As String = Me.Get_RespuestaFile(xArchivo)
-        Me.FE_Ejecutar_Externo(xUsuario, xPass, xArchivo)
-        If System.IO.File.Exists(lRespuesta_File) Then
+        If Me.FE_Ejecutar_Externo(xUsuario, xPass, xArchivo) = 0 AndAlso System.IO.File.Exists(lRespuesta_File) Then
             Try
                 Dim sr As New System.IO.StreamReader(lRespuesta_File)
                 Dim line As String
@@ -93,8 +92,8 @@ Public Class DALSATRA_FERemito_Electronico
     ''' Returns the tool's exit code, or -1 when it could not be started.
     ''' </summary>
     Public Function FE_Ejecutar_Externo(xUsuario As String, xPass As String, xArchivo As String)
-        Dim lParam_Externo As String = " /Logging " & Me.Logging.ToString & " /Remito" & " /Path " & Me.Serializar & " /Head " & Me.Serializar_Head
-        Dim lParam As String = " /Usuario " & xUsuario & " /Pass " & xPass & " /Archivo " & xArchivo
+        Dim lParam_Externo As String = " /Logging " & Me.Logging.ToString & " /Remito" & " /Path " & Procesos.Argumento(Me.Serializar) & " /Head " & Procesos.Argumento(Me.Serializar_Head)
+        Dim lParam As String = " /Usuario " & Procesos.Argumento(xUsuario) & " /Pass " & Procesos.Argumento(xPass) & " /Archivo " & Procesos.Argumento(xArchivo)
 
         ' The tool must sit in Path_Externo, which is also its working directory.
         Dim PI As New ProcessStartInfo(System.IO.Path.Combine(Me.Path_Externo, "DALSATRA.FE.Tools.exe"), lParam_Externo & " " & lParam)
@@ -115,6 +114,9 @@ Public Class DALSATRA_FERemito_Electronico
         Try
             p = System.Diagnostics.Process.Start(PI)
             pid = p.Id
+            ' Both streams are drained, so the tool never blocks on a full pipe.
+            p.BeginOutputReadLine()
+            p.BeginErrorReadLine()
 
             ' No timeout, so this blocks until the tool exits.
             p.WaitForExit()
@@ -122,6 +124,7 @@ Public Class DALSATRA_FERemito_Electronico
                 lExitCode = p.ExitCode
                 Me.Guardar_Log("ExitCode: " & p.ExitCode.ToString)
             End If
+            p.Close()
         Catch ex As Exception
             ' Start failures are only logged. The caller then finds no reply file.
             Me.Guardar_Log("Error: " & ex.Message)

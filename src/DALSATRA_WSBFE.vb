@@ -69,8 +69,8 @@ Public Class DALSATRA_WSBFE
         oLast_CBTE.Pto_venta = nPtoVta
         Try
             oRta = oWSBFE.BFEGetLast_CMP(oLast_CBTE)
-            ' Any failure, including a missing result, is swallowed and returns Nothing, possibly
-            ' with nUltimo unchanged.
+            ' Any failure, including a missing result, reaches the caller as a DALSATRA_FEWS_Error,
+            ' possibly with nUltimo unchanged.
             nUltimo = oRta.BFEResult_LastCMP.Cbte_nro
             If nUltimo > 0 Then
                 Dim Fecha As String = oRta.BFEResult_LastCMP.Cbte_fecha
@@ -81,9 +81,8 @@ Public Class DALSATRA_WSBFE
             End If
             Return oRta
         Catch ex As Exception
-
+            Throw New DALSATRA_FEWS_Error(DALSATRA_FEWS_Error_Codes.GESFE_ErrWS_Generico, ex)
         End Try
-        Return Nothing
     End Function
 
     Function FE_Procesar_CPBT(ByVal oCPBT As Object) As WSBFE.BFEResponseAuthorize
@@ -145,9 +144,8 @@ Public Class DALSATRA_WSBFE
             Dim oSalida As WSBFE.BFEResponseAuthorize = oWSBFE.BFEAuthorize(oBFEAuthRequest, oBFERequest)
             Return oSalida
         Catch ex As Exception
-
+            Throw New DALSATRA_FEWS_Error(DALSATRA_FEWS_Error_Codes.GESFE_ErrWS_Generico, ex)
         End Try
-        Return Nothing
     End Function
 
     Public ReadOnly Property Libreria As FE_AssemblyName

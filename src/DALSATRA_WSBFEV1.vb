@@ -532,7 +532,7 @@ Option Explicit On
         Dim oRespuesta As New WSBFEv1.BFEResponse_NCM
         Try
             oRespuesta = oWSBFEv1.BFEGetPARAM_NCM(oFEAuthRequest)
-            Salida_Serializar(oRespuesta, GetType(WSBFEv1.BFEResponse_NCM), "CPBTBV1_GetTipoOpcional")
+            Salida_Serializar(oRespuesta, GetType(WSBFEv1.BFEResponse_NCM), "CPBTBV1_GetNCM")
             Return oRespuesta
         Catch ex As Exception
             Throw ex

@@ -129,6 +129,7 @@ Public Class DALSATRA_WSFE
         oCPBT.PtoVta = PtoVta
         oCPBT.TipoCbte = TipoCbte
         Salida_Serializar(oCPBT, GetType(WSFE.FELastCMPtype))
+        Dim oFalla As Exception
         Try
             ' A successful reply returns here, so the auto-hide below runs only after a failed
             ' call.
@@ -137,7 +138,7 @@ Public Class DALSATRA_WSFE
             Return Salida
 
         Catch ex As Exception
-
+            oFalla = ex
         End Try
 
         Try
@@ -145,8 +146,8 @@ Public Class DALSATRA_WSFE
         Catch ex As Exception
 
         End Try
-        ' Every service failure ends here. The caller gets Nothing and never the exception.
-        Return Nothing
+        ' Every service failure ends here, and reaches the caller as a DALSATRA_FEWS_Error.
+        Throw New DALSATRA_FEWS_Error(DALSATRA_FEWS_Error_Codes.GESFE_ErrWS_Generico, oFalla)
     End Function
     ''' <summary>
     ''' Obtiene y procesa un objeto FETalonario (Interfaz FE_Comprobante)   
@@ -202,12 +203,13 @@ Public Class DALSATRA_WSFE
 
         ' The request is saved before sending, so the file exists even when the call fails.
         Salida_Serializar(fecr, GetType(WSFE.FERequest))
+        Dim oFalla As Exception
         Try
             oSalida = objWSFE.FEAutRequest(objFEAuthRequest, fecr)
             Salida_Serializar(oSalida, GetType(WSFE.FEResponse))
             Return oSalida
         Catch ex As Exception
-
+            oFalla = ex
         End Try
 
         Try
@@ -215,7 +217,7 @@ Public Class DALSATRA_WSFE
         Catch ex As Exception
 
         End Try
-        Return Nothing
+        Throw New DALSATRA_FEWS_Error(DALSATRA_FEWS_Error_Codes.GESFE_ErrWS_Generico, oFalla)
     End Function
 
     ''' <summary>

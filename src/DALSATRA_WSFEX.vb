@@ -376,7 +376,7 @@ Public Class DALSATRA_WSFEX
         Return FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, Nothing, 0, 0, Now)
     End Function
 
-    Public Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Integer, ByRef xFCE_CAE As Integer, ByRef xFCE_Venc As Date) As WSFEX.FEXGetCMPResponse
+    Public Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Integer, ByRef xFCE_CAE As Long, ByRef xFCE_Venc As Date) As WSFEX.FEXGetCMPResponse
         Dim oReq As New WSFEX.ClsFEXGetCMP
         Dim oRes As New WSFEX.FEXGetCMPResponse
         xFCE_ID = 0
@@ -396,7 +396,7 @@ Public Class DALSATRA_WSFEX
 
             Salida_Serializar(oRes, GetType(WSFEX.FEXGetCMPResponse), "CPBT_Anterior_Respuesta", Cbte_nro)
             ' If the result is missing, ID and CAE stay at zero and xFCE_Venc keeps its incoming
-            ' value. A 14-digit CAE does not fit the Integer and leaves it at zero.
+            ' value.
             Try
                 xFCE_ID = oRes.FEXResultGet.Id
                 xFCE_Venc = Date.ParseExact(oRes.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)

@@ -358,7 +358,7 @@ Public Class DALSATRA_WSFEXv1
         Return FE_Comprobantes_Anteriores(sCuit, nTipo_cbte, nPtoVta, Cbte_nro, Nothing, 0, 0, Now)
     End Function
 
-    Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Integer, ByRef xFCE_CAE As Integer, ByRef xFCE_Venc As Date) As FEXGetCMPResponse
+    Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Integer, ByRef xFCE_CAE As Long, ByRef xFCE_Venc As Date) As FEXGetCMPResponse
         Dim oComprobantesxAutorizar As New WSFEXv1.ClsFEXGetCMP
         Dim oFE_Auth As New WSFEXv1.FEXGetCMPResponse
         ' Both are reset, so a failed call or conversion leaves them at 0. xFCE_Venc is not reset
@@ -382,10 +382,9 @@ Public Class DALSATRA_WSFEXv1
 
             Try
                 ' A failed conversion skips the remaining lines; values already assigned stay.
-                ' A 14-digit CAE does not fit the Integer and leaves it at 0.
                 xFCE_ID = CType(oFE_Auth.FEXResultGet.Id, Integer)
                 xFCE_Venc = Date.ParseExact(oFE_Auth.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
-                xFCE_CAE = CType(oFE_Auth.FEXResultGet.Cae, Integer)
+                xFCE_CAE = CType(oFE_Auth.FEXResultGet.Cae, Long)
 
             Catch ex As Exception
 

@@ -227,6 +227,7 @@ Public Class FE_Login_AGIP
         lcPB.ProgressBar1.Value = lcPB.ProgressBar1.Minimum
         ' Checked before any store or network access.
         If Not File.Exists(Certificado) Then
+            lcPB.Hide()
             oError = New DALSATRA_FELogin_Error(DALSATRA_FELogin_Error_Codes.GESFE_Err_Certificado_NoExistente)
             Throw oError
         End If
@@ -256,6 +257,7 @@ Public Class FE_Login_AGIP
                 lcPB.ProgressBar1.Value += 1
                 Certificado_Guardar(objTicketRespuesta)
             Catch ex As Exception
+                lcPB.Hide()
                 ' The type test is exact, so only a DALSATRA_FELogin_Error wrapped by the call
                 ' is rethrown unchanged. Any other failure, including one in
                 ' Certificado_Guardar, becomes GESFE_Err_Error_De_Certificado.
@@ -285,11 +287,10 @@ Public Class FE_Login_AGIP
         Token = oTR.Token
         Sign = oTR.Sign
         ExpirationTime = oTR.ExpirationTime
-        ' The store key is the 11 characters starting at the fourth character of the file
-        ' name, so "ABC12345678901X.pfx" gives "12345678901". It must match the key in
-        ' Certificado_Obtener, or saved tickets are never found. Names shorter than 14
-        ' characters throw here, outside the Try.
-        Certificado_Nombre = CertificadoFirmante.Name.Substring(3, 11)
+        ' The store key is up to 11 characters starting at the fourth character of the file
+        ' name, so "ABC12345678901X.pfx" gives "12345678901" and "clave.pfx" gives "ve.pfx". It
+        ' must match the key in Certificado_Obtener, or saved tickets are never found.
+        Certificado_Nombre = Mid(CertificadoFirmante.Name, 4, 11)
         Service = oTR.Service
         Try
             lFE_Registro.Guardar_Ticket_Activo(GenerationTime, Token, Sign, ExpirationTime, Certificado_Nombre, Service)
@@ -310,7 +311,7 @@ Public Class FE_Login_AGIP
         Dim Service As String = ""
         '--------------------------
         Dim CertificadoFirmante As New FileInfo(Certificado)
-        Certificado_Nombre = CertificadoFirmante.Name.Substring(3, 11)
+        Certificado_Nombre = Mid(CertificadoFirmante.Name, 4, 11)
         Service = IDServicio
         '--------------------------
         Try

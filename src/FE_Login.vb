@@ -343,6 +343,7 @@ Partial Public Class FE_Login
         lcPB.ProgressBar1.Value = lcPB.ProgressBar1.Minimum
         ' Checked before any ticket work. oError is set so the caller can read it after catching.
         If Not IO.File.Exists(Certificado) Then
+            lcPB.Hide()
             oError = New DALSATRA.FE.DALSATRA_FELogin_Error(DALSATRA.FE.DALSATRA_FELogin_Error_Codes.GESFE_Err_Certificado_NoExistente)
             Throw oError
         End If
@@ -380,6 +381,7 @@ Partial Public Class FE_Login
                 'Paso 3: Guardar el ultimo TA
                 Certificado_Guardar(objTicketRespuesta)
             Catch excepcionAlObtenerTicket As Exception
+                lcPB.Hide()
                 If excepcionAlObtenerTicket.InnerException Is Nothing = False Then
                     ' Only an inner exception of exactly the DALSATRA_FELogin_Error type is passed
                     ' on as is. A dummy instance is built just to get that type, and subclasses do
@@ -411,10 +413,9 @@ Partial Public Class FE_Login
         lToken = oTR.Token
         lSign = oTR.Sign
         lExpirationTime = oTR.ExpirationTime
-        ' Takes 11 characters starting at the fourth character of the signing file's name as the
-        ' key for the stored ticket. A name shorter than 14 characters throws here, outside the
-        ' Try. Inside Obtener_TA that surfaces as GESFE_Err_Error_De_Certificado.
-        lName = fileInfo.Name.Substring(3, 11)
+        ' Takes up to 11 characters starting at the fourth character of the signing file's name
+        ' as the key for the stored ticket. A shorter name gives a shorter key.
+        lName = Mid(fileInfo.Name, 4, 11)
         lService = oTR.Service
         Try
             If lFE_Registro Is Nothing = False Then
@@ -432,10 +433,8 @@ Partial Public Class FE_Login
         Dim lName As String = ""
         Dim lService As String = ""
         Dim fileInfo As New FileInfo(Certificado)
-        ' Must build the same 11-character key as Certificado_Guardar, or a saved ticket is never
-        ' found again. A name shorter than 14 characters throws, which Obtener_TA treats as "no
-        ' stored ticket".
-        lName = fileInfo.Name.Substring(3, 11)
+        ' Must build the same key as Certificado_Guardar, or a saved ticket is never found again.
+        lName = Mid(fileInfo.Name, 4, 11)
         lService = IDServicio
         Try
             If lFE_Registro Is Nothing = False Then

@@ -343,8 +343,8 @@ Public Class DALSATRA_FEARBA_IIBB_Pedido
     End Function
 
     ''' <summary>
-    ''' Returns the XML text, or "" if serialization fails. Every exception is swallowed,
-    ''' including those from SetHash. On failure xArchivo may keep its incoming value.
+    ''' Returns the XML text, or "" if serialization fails. An error writing the file or from
+    ''' SetHash reaches the caller, so a missing or unrenamed file is never taken as the request.
     ''' </summary>
     Public Function Serializar(ByVal oSalida As Object _
                                 , ByVal oType As System.Type _
@@ -383,6 +383,7 @@ Public Class DALSATRA_FEARBA_IIBB_Pedido
             SetHash(xArchivo, True)
         Catch ex As Exception
             Dim stop_a As Integer = 1
+            Throw
         End Try
         Return Serializado
     End Function
@@ -624,6 +625,7 @@ End Class
             xRespuesta.TextoPlano += xNextLine
         Loop
         pResp.Close()
+        File.Delete(xArchivo)
         ' Throws XmlException if the reply is not well-formed XML. Nothing here catches it, so
         ' it reaches the caller.
         xRespuesta.Leer_Respuesta()

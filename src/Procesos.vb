@@ -3,7 +3,7 @@ Imports System.Net
 
 ''' <summary>
 ''' HTTP helpers for ARBA's services: a multipart/form-data POST of text fields and files, and
-''' saving its reply to a file.
+''' saving its reply to a file. Also quotes the arguments passed to the external tool.
 ''' </summary>
 Public Module Procesos
     Public Enum typeParam
@@ -65,4 +65,13 @@ Public Module Procesos
             rs.CopyTo(fs)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' One command-line argument, in quotes so that spaces stay inside it: a quote is escaped, and
+    ''' the backslashes before it or at the end are doubled. For example, C:\a b\ gives "C:\a b\\".
+    ''' </summary>
+    Friend Function Argumento(ByVal x As String) As String
+        Dim s As String = Text.RegularExpressions.Regex.Replace(If(x, ""), "(\\*)""", "$1$1\""")
+        Return Chr(34) & Text.RegularExpressions.Regex.Replace(s, "(\\+)$", "$1$1") & Chr(34)
+    End Function
 End Module

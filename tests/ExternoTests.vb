@@ -15,7 +15,7 @@ Public Class ExternoTests
     End Function
 
     Private Shared Function Servicio(ByVal dir As String, ByVal reg As Registro) As DALSATRA_WSFEV1
-        Dim fe As New DALSATRA_WSFEV1 With {.Cuit_Emisor = "20111111112", .Serializar = dir, .Serializar_Head = "EX", .FE_Registro = reg, .Path_Externo = Herramienta()}
+        Dim fe As New DALSATRA_WSFEV1 With {.Cuit_Emisor = "20111111112", .Serializar = dir, .Serializar_Head = "E X", .FE_Registro = reg, .Path_Externo = Herramienta()}
         fe.WS_URL = Url & "wsfev1/service.asmx"
         fe.Login_Ticket = Ticket("wsfe")
         Return fe
@@ -39,6 +39,10 @@ Public Class ExternoTests
         Assert.Contains(r.FeDetResp(0).CAE, CStr(reg_resp(2)))
         Assert.Equal("A", reg_resp(5))
         Assert.Equal(nro + 1, fe.FE_Ultimo_Comprobante(7, 6, nro).CbteNro)
+
+        ' Without the tool, the response an earlier run left for this voucher is not taken.
+        fe.Path_Externo = Carpeta()
+        Assert.Null(fe.FE_Procesar_CPBT_externo(c))
     End Sub
 
     <Fact>
@@ -48,12 +52,21 @@ Public Class ExternoTests
         Assert.Equal(1, fe.FE_Ejecutar_Externo(99))
         fe.Path_Externo = Carpeta()
         Assert.Equal(-1, fe.FE_Ejecutar_Externo(99))
+
+        ' A tool that writes more than a pipe holds to both streams still runs to its end.
+        fe.Path_Externo = Carpeta()
+        File.WriteAllText(Path.Combine(fe.Path_Externo, "DALSATRA.FE.Tools.exe"), "#!/bin/sh" & vbLf & "yes salida | head -c 300000" & vbLf & "yes error | head -c 300000 >&2" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & Path.Combine(fe.Path_Externo, "DALSATRA.FE.Tools.exe")).WaitForExit()
+        Dim re As New DALSATRA_FERemito_Electronico With {.Path_Externo = fe.Path_Externo}
+        Assert.True(Threading.Tasks.Task.Run(Function() fe.FE_Ejecutar_Externo(99)).Wait(30000))
+        Assert.True(Threading.Tasks.Task.Run(Function() re.FE_Ejecutar_Externo("u", "p", "a.txt")).Wait(30000))
     End Sub
 
     <Fact>
     Public Sub Presentar_Remito_Externo_reads_the_reply_the_tool_leaves()
         Dim re As New DALSATRA_FERemito_Electronico With {.Path_Externo = Herramienta()}
-        Dim f As String = Path.Combine(Carpeta(), "TB_30711111113_000001_001_20240601_000009.txt")
+        ' A folder whose name holds a space reaches the tool whole.
+        Dim f As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Carpeta(), "con espacio")).FullName, "TB_30711111113_000001_001_20240601_000009.txt")
         File.WriteAllLines(f, {"01|30711111113",
             "02|20240601|91R000100000009|20240601|0800|E|0|||20111111112|CLIENTE SA|0|CALLE|100|||||1900|LA PLATA|B|||30711111113|EMPRESA SA|0|CALLE|1||||||1900|LA PLATA|B|||AAA111||R|150000",
             "03|123456|1|10|P1|PRODUCTO|UNIDADES|10", "04|1"})
@@ -71,5 +84,8 @@ Public Class ExternoTests
         Assert.Equal(0, vacio.Comprobantes.Cantidad)
         Assert.Equal("", resp)
         Assert.Same(r, re.Remito_Respuesta)
+        ' Nor is the reply an earlier run left for the same file taken.
+        Assert.Equal(0, re.Presentar_Remito_Externo("30711111113", "cot5678", f, resp).Comprobantes.Cantidad)
+        Assert.Equal("", resp)
     End Sub
 End Class

@@ -23,6 +23,11 @@ Public Class LoginTests
         Assert.Equal(ta.Token, ta2.Token)
         Assert.Equal(ta.Sign, ta2.Sign)
         Assert.Equal(ta.Token, again.Obtener_TA(Pfx).Token)
+
+        ' A file name shorter than 14 characters, as the default one is, still gets its ticket stored.
+        Dim corto As String = Path.Combine(Carpeta(), "clave.pfx")
+        File.Copy(Pfx, corto)
+        Assert.Equal(login.Obtener_TA(corto).Token, again.Obtener_TA(corto).Token)
     End Sub
 
     <Fact>
@@ -45,6 +50,12 @@ Public Class LoginTests
         login.FE_Registro = Nothing
         login.Obtener_TA()
         Assert.NotNull(login.Obtener_TA().Token)
+
+        ' A file name shorter than 14 characters, as the default one is, still gets its ticket stored.
+        Dim corto As String = Path.Combine(Carpeta(), "clave.pfx")
+        File.Copy(Pfx, corto)
+        login.FE_Registro = reg
+        Assert.Equal(login.Obtener_TA(corto).Token, again.Obtener_TA(corto).Token)
     End Sub
 
     <Fact>

@@ -146,5 +146,10 @@ Public Class WSBFETests
         EnUS(Sub() Assert.NotNull(b.FE_Ultimo_Comprobante(1, 11, fecha, n)))
         Assert.Equal(CInt(c.Cbte_nro), n)
         Assert.Equal(#3/5/2024#, fecha)
+
+        ' The service cannot be reached: the error reaches the caller.
+        Global.DALSATRA.FE.My.MySettings.Default("DALSATRA_FE_WSBFEv1_Service") = "http://127.0.0.1:1/wsbfe/service.asmx"
+        b = New DALSATRA_WSBFE With {.Cuit_Emisor = Cuit, .Login_Ticket = b.Login_Ticket}
+        Assert.IsType(Of Net.WebException)(Assert.Throws(Of DALSATRA_FEWS_Error)(Function() b.FE_Procesar_CPBT(c)).Error_Original)
     End Sub
 End Class

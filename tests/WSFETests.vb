@@ -36,7 +36,7 @@ Public Class WSFETests
     End Sub
 
     <Fact>
-    Public Sub Refusals_come_back_in_the_answer_and_failures_as_Nothing()
+    Public Sub Refusals_come_back_in_the_answer_and_failures_as_errors()
         Dim w As DALSATRA_WSFE = Nuevo(Url & "wsfe/service.asmx", Carpeta())
         ' A number that does not follow on, or amounts that do not add up: resultado R with its motivo.
         Dim d As WSFE.FEDetalleResponse = w.FE_Procesar_CPBT(Factura(12, 2, 121.0)).FedResp.Single()
@@ -51,11 +51,11 @@ Public Class WSFETests
         Assert.Equal(1000, w.FE_Ultimo_Comprobante(12, 1).RError.percode)
         Assert.Null(w.FE_Procesar_CPBT(Factura(12, 1, 121.0)).FedResp)
 
-        ' The service cannot be reached: Nothing, and only the request is saved.
+        ' The service cannot be reached: the error, and only the request is saved.
         Dim dir As String = Carpeta()
         w = Nuevo("http://127.0.0.1:1/wsfe/service.asmx", dir)
-        Assert.Null(w.FE_Ultimo_Comprobante(12, 1))
-        Assert.Null(w.FE_Procesar_CPBT(Factura(12, 1, 121.0)))
+        Assert.IsType(Of Net.WebException)(Assert.Throws(Of DALSATRA_FEWS_Error)(Function() w.FE_Ultimo_Comprobante(12, 1)).Error_Original)
+        Assert.IsType(Of Net.WebException)(Assert.Throws(Of DALSATRA_FEWS_Error)(Function() w.FE_Procesar_CPBT(Factura(12, 1, 121.0))).Error_Original)
         Assert.True(File.Exists(Path.Combine(dir, "FERequest.xml")))
         Assert.False(File.Exists(Path.Combine(dir, "FEResponse.xml")))
     End Sub

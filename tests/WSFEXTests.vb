@@ -188,8 +188,8 @@ Public Class WSFEXTests
 
         Dim back As New ExpoComprobante With {.Cliente = "", .Moneda_ctz = 0, .Tipo_cbte = 0, .fecha_cbte = Date.MinValue}
         Dim obj As Object = back
-        Dim id As Integer, caeInt As Integer = 5, venc As Date
-        ws.FE_Comprobantes_Anteriores("20111111112", 19, 1, CInt(c.Cbte_nro), obj, id, caeInt, venc)
+        Dim id As Integer, caeLng As Long = 5, venc As Date
+        ws.FE_Comprobantes_Anteriores("20111111112", 19, 1, CInt(c.Cbte_nro), obj, id, caeLng, venc)
         Assert.Equal(c.ID, back.ID)
         Assert.Equal(c.fecha_cbte, back.fecha_cbte)
         Assert.Equal(19, back.Tipo_cbte)
@@ -199,8 +199,7 @@ Public Class WSFEXTests
         Assert.Equal(150.5, back.imp_total)
         Assert.Equal(CInt(c.ID), id)
         Assert.Equal(c.fecha_cbte.AddDays(10), venc)
-        ' A 14-digit CAE does not fit the Integer parameter.
-        Assert.Equal(0, caeInt)
+        Assert.Equal(CLng(cae), caeLng)
 
         r = ws.FE_Comprobantes_Anteriores("20111111112", 19, 1, 99999)
         Assert.Equal(1100, CInt(r.FEXErr.ErrCode))
