@@ -186,7 +186,7 @@ Partial Public Class DALSATRA_WSFEV1
             Dim namespaces As XmlSerializerNamespaces = New XmlSerializerNamespaces()
             namespaces.Add("", "")
             ' The number becomes text here, and an empty string when CPBT is 0.
-            Dim sCPBT As String = New String(CType(IIf(CPBT = 0, "", CPBT.ToString), Char()))
+            Dim sCPBT As String = If(CPBT = 0, "", CPBT.ToString)
             Dim serializer As XmlSerializer = New XmlSerializer(oType)
 
             ' Nothing is written or recorded unless Serializar holds a folder path. This applies

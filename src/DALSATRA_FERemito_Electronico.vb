@@ -306,7 +306,7 @@ Public Class DALSATRA_FERemito_Electronico
     Public Sub Salida_Serializar(ByVal oSalida As Object, ByVal oType As System.Type, ByVal Nombre As String, ByVal CPBT As Integer, ByVal Tipo As Integer)
         Try
             Dim xmlnsEmpty As New System.Xml.Serialization.XmlSerializerNamespaces()
-            Dim sCPBT As New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim sCPBT As String = If(CPBT = 0, "", CPBT.ToString)
             Dim ser As New System.Xml.Serialization.XmlSerializer(oType)
             Dim stream1 As System.IO.StreamWriter
             Dim Salida_Texto As String

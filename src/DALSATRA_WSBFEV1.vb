@@ -118,7 +118,7 @@ Option Explicit On
             ' The file name is prefixed with the invoice number, for example CPBT 123 with
             ' Nombre "CPBTBv1_Pedido" gives "123_CPBTBv1_Pedido.xml". CPBT 0 gives an empty
             ' prefix, so "_Nombre.xml".
-            Dim xCPBT As New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim xCPBT As String = If(CPBT = 0, "", CPBT.ToString)
             Dim x As New System.Xml.Serialization.XmlSerializer(oType)
             ' With Serializar empty or blank, nothing is written and FE_Registro is not called
             ' either.

@@ -107,7 +107,7 @@ Public Class DALSATRA_WSFECRED
         Try
             Dim lSerializador_Namespace As New System.Xml.Serialization.XmlSerializerNamespaces()
 
-            Dim lNombre_C As New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim lNombre_C As String = If(CPBT = 0, "", CPBT.ToString)
 
             Dim lSerializador As New System.Xml.Serialization.XmlSerializer(oType)
 

@@ -98,7 +98,7 @@ Public Class DALSATRA_WSFEX
 
             ' Zero gives no prefix. For example, CPBT 15 with Nombre "CPBT_Pedido" gives
             ' "15_CPBT_Pedido.xml" inside the Serializar folder.
-            Dim lcPBT = New [String](IIf(CPBT = 0, "", CPBT.ToString()))
+            Dim lcPBT = If(CPBT = 0, "", CPBT.ToString())
             Dim SerializerObj As New XmlSerializer(oType)    'guarda la clase
 
 
@@ -243,50 +243,50 @@ Public Class DALSATRA_WSFEX
 
         oWSFEX.Url = WS_URL
         ' The CUIT comes from the voucher's Origen_Cuit, not from Cuit_Emisor.
-        oFEXAuthRequest.Cuit = CType(oCPBT, Object).Origen_Cuit
+        oFEXAuthRequest.Cuit = oCPBT.Origen_Cuit
 
         With oReq
-            .Id = CType(oCPBT, Object).ID
+            .Id = oCPBT.ID
 
-            .Fecha_cbte = Format(CType(oCPBT, Object).fecha_cbte, "yyyyMMdd")
+            .Fecha_cbte = Format(oCPBT.fecha_cbte, "yyyyMMdd")
 
-            .Tipo_cbte = CType(oCPBT, Object).Tipo_cbte
-            .Punto_vta = CType(oCPBT, Object).punto_vta
-            .Cbte_nro = CType(oCPBT, Object).Cbte_nro
+            .Tipo_cbte = oCPBT.Tipo_cbte
+            .Punto_vta = oCPBT.punto_vta
+            .Cbte_nro = oCPBT.Cbte_nro
 
-            .Tipo_expo = CType(oCPBT, Object).Tipo_expo
+            .Tipo_expo = oCPBT.Tipo_expo
 
             ' "N" is sent as an empty string for types 20 and 21 or export types 2 and 4. Any
             ' other value is passed through.
-            .Permiso_existente = IIf(((CType(oCPBT, Object).Tipo_cbte = 20 Or CType(oCPBT, Object).Tipo_cbte = 21) Or (CType(oCPBT, Object).Tipo_expo = 2 Or CType(oCPBT, Object).Tipo_expo = 4)) And CType(oCPBT, Object).Permiso_existente = "N", "", CType(oCPBT, Object).Permiso_existente)
+            .Permiso_existente = IIf(((oCPBT.Tipo_cbte = 20 Or oCPBT.Tipo_cbte = 21) Or (oCPBT.Tipo_expo = 2 Or oCPBT.Tipo_expo = 4)) And oCPBT.Permiso_existente = "N", "", oCPBT.Permiso_existente)
 
-            .Dst_cmp = CType(oCPBT, Object).Dst_cmp
+            .Dst_cmp = oCPBT.Dst_cmp
 
-            .Cliente = CType(oCPBT, Object).Cliente
-            .Cuit_pais_cliente = CType(oCPBT, Object).Cuit_pais_cliente
-            .Domicilio_cliente = CType(oCPBT, Object).Domicilio_cliente
+            .Cliente = oCPBT.Cliente
+            .Cuit_pais_cliente = oCPBT.Cuit_pais_cliente
+            .Domicilio_cliente = oCPBT.Domicilio_cliente
 
-            .Id_impositivo = CType(oCPBT, Object).Id_impositivo
-            .Moneda_Id = CType(oCPBT, Object).Moneda_Id
-            .Moneda_ctz = CType(oCPBT, Object).Moneda_ctz
+            .Id_impositivo = oCPBT.Id_impositivo
+            .Moneda_Id = oCPBT.Moneda_Id
+            .Moneda_ctz = oCPBT.Moneda_ctz
 
-            .Obs_comerciales = CType(oCPBT, Object).Obs_comerciales
-            .Imp_total = CType(oCPBT, Object).imp_total
-            .Obs = CType(oCPBT, Object).Obs
+            .Obs_comerciales = oCPBT.Obs_comerciales
+            .Imp_total = oCPBT.imp_total
+            .Obs = oCPBT.Obs
 
-            .Forma_pago = CType(oCPBT, Object).Forma_pago
+            .Forma_pago = oCPBT.Forma_pago
 
-            .Incoterms = CType(oCPBT, Object).Incoterms
-            .Incoterms_Ds = CType(oCPBT, Object).Incoterms_DS
-            .Idioma_cbte = CType(oCPBT, Object).Idioma_cbte
+            .Incoterms = oCPBT.Incoterms
+            .Incoterms_Ds = oCPBT.Incoterms_DS
+            .Idioma_cbte = oCPBT.Idioma_cbte
 
         End With
 
         ' With no items, oReq.Items stays unset.
-        If CType(oCPBT, Object).Items.Count > 0 Then
-            ReDim oItems(CType(oCPBT, Object).Items.Count - 1)
+        If oCPBT.Items.Count > 0 Then
+            ReDim oItems(oCPBT.Items.Count - 1)
             nIndice = 0
-            For Each fi As Object In CType(oCPBT, Object).Items
+            For Each fi As Object In oCPBT.Items
                 oItems(nIndice) = New WSFEX.Item
 
                 With oItems(nIndice)
@@ -308,13 +308,13 @@ Public Class DALSATRA_WSFEX
             oReq.Items = oItems
         End If
 
-        If CType(oCPBT, Object).Comprobantes_Asociados.Count > 0 Then
+        If oCPBT.Comprobantes_Asociados.Count > 0 Then
             ' Associated vouchers are sent only for types 20 and 21. For other types they are
             ' ignored.
-            If CType(oReq.Tipo_cbte = 20 Or oReq.Tipo_cbte = 21, Integer) Then
-                ReDim oCmps_asoc(CType(oCPBT, Object).Comprobantes_Asociados.Count - 1)
+            If oReq.Tipo_cbte = 20 Or oReq.Tipo_cbte = 21 Then
+                ReDim oCmps_asoc(oCPBT.Comprobantes_Asociados.Count - 1)
                 nIndice = 0
-                For Each fi As Object In CType(oCPBT, Object).Comprobantes_Asociados
+                For Each fi As Object In oCPBT.Comprobantes_Asociados
                     oCmps_asoc(nIndice) = New WSFEX.Cmp_asoc
 
                     With oCmps_asoc(nIndice)
@@ -330,12 +330,12 @@ Public Class DALSATRA_WSFEX
         End If
 
         Dim oPermiso() As WSFEX.Permiso
-        If CType(oCPBT, Object).Permisos.Count > 0 Then
+        If oCPBT.Permisos.Count > 0 Then
             ' Permits are sent only for type 19.
             If oReq.Tipo_cbte = 19 Then
-                ReDim oPermiso(CType(oCPBT, Object).Permisos.Count - 1)
+                ReDim oPermiso(oCPBT.Permisos.Count - 1)
                 nIndice = 0
-                For Each fi As Object In CType(oCPBT, Object).Permisos
+                For Each fi As Object In oCPBT.Permisos
                     oPermiso(nIndice) = New WSFEX.Permiso
 
                     With oPermiso(nIndice)
@@ -351,14 +351,14 @@ Public Class DALSATRA_WSFEX
 
 
         ' Only the Cuit is logged, never the token or sign.
-        Salida_Serializar(New WSFEX.ClsFEXAuthRequest With {.Cuit = oFEXAuthRequest.Cuit}, GetType(WSFEX.ClsFEXAuthRequest), "CPBT_Autorizacion", CType(oCPBT, Object).Cbte_nro)
+        Salida_Serializar(New WSFEX.ClsFEXAuthRequest With {.Cuit = oFEXAuthRequest.Cuit}, GetType(WSFEX.ClsFEXAuthRequest), "CPBT_Autorizacion", oCPBT.Cbte_nro)
 
-        Salida_Serializar(oReq, GetType(ClsFEXRequest), "CPBT_Pedido", CType(oCPBT, Object).Cbte_nro)
+        Salida_Serializar(oReq, GetType(ClsFEXRequest), "CPBT_Pedido", oCPBT.Cbte_nro)
         Try
 
             oRes = oWSFEX.FEXAuthorize(oFEXAuthRequest, oReq)
 
-            Salida_Serializar(oRes, GetType(WSFEX.FEXResponseAuthorize), "CPBT_Respuesta", CType(oCPBT, Object).Cbte_nro)
+            Salida_Serializar(oRes, GetType(WSFEX.FEXResponseAuthorize), "CPBT_Respuesta", oCPBT.Cbte_nro)
 
             Return oRes
 

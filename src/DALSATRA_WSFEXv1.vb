@@ -30,7 +30,7 @@ Public Class DALSATRA_WSFEXv1
 
     Sub New()
         ' This setting is process-wide and is made before any request is sent.
-        System.Net.ServicePointManager.SecurityProtocol = 3072
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
         ' Running the setter points the proxy at the test endpoint. A new instance talks to the
         ' test service until Testing is set to False.
         Testing = True
@@ -92,7 +92,7 @@ Public Class DALSATRA_WSFEXv1
             namespaces.Add("", "")
             ' CPBT 0 gives an empty prefix: CPBT 123 with Nombre "CPBT_Pedido" makes
             ' "123_CPBT_Pedido.xml", and CPBT 0 makes "_CPBT_Pedido.xml".
-            Dim nArchivo = New String(CType(IIf(CPBT = 0, "", CPBT.ToString), Char()))
+            Dim nArchivo = If(CPBT = 0, "", CPBT.ToString)
             Dim xmlSerializer = New XmlSerializer(oType)
 
             ' Nothing is written or registered unless Serializar holds a folder path; the default
@@ -204,7 +204,7 @@ Public Class DALSATRA_WSFEXv1
         ' caller.
         oComprobantesxAutorizar.Cuit = CLng(Cuit_Emisor)
         oComprobantesxAutorizar.Cbte_Tipo = CType(nTipo_cbte, Short)
-        oComprobantesxAutorizar.Pto_venta = CInt(nPtoVta)
+        oComprobantesxAutorizar.Pto_venta = nPtoVta
         Salida_Serializar(oComprobantesxAutorizar, GetType(ClsFEX_LastCMP), "Ult_CPBT_Pedido")
         Try
             oFE_Auth = oWSFEX.FEXGetLast_CMP(oComprobantesxAutorizar)
@@ -372,8 +372,8 @@ Public Class DALSATRA_WSFEXv1
 
         With oComprobantesxAutorizar
             .Cbte_tipo = CType(nTipo_cbte, Short)
-            .Punto_vta = CInt(nPtoVta)
-            .Cbte_nro = CInt(Cbte_nro)
+            .Punto_vta = nPtoVta
+            .Cbte_nro = Cbte_nro
         End With
         Salida_Serializar(oComprobantesxAutorizar, GetType(ClsFEXGetCMP), "CPBT_Anterior", Cbte_nro)
         Try

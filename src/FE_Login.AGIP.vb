@@ -93,7 +93,7 @@ Public Class FE_Login_AGIP
             Dim XmlPrefix As New XmlSerializerNamespaces()
             ' The file name prefix is empty for CPBT 0. For example, CPBT 0 with "TAO" writes
             ' "_TAO.xml", and CPBT 15 writes "15_TAO.xml".
-            Dim strArch As String = New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim strArch As String = If(CPBT = 0, "", CPBT.ToString)
             Dim XmlSalida As New XmlSerializer(oType)
             ' An empty Serializar turns off both the XML file and the Registrar trace. A
             ' Nothing value throws here and is swallowed by the outer Catch.
@@ -262,7 +262,7 @@ Public Class FE_Login_AGIP
                 ' is rethrown unchanged. Any other failure, including one in
                 ' Certificado_Guardar, becomes GESFE_Err_Error_De_Certificado.
                 If Not ex.InnerException Is Nothing Then
-                    If ex.InnerException.GetType Is New DALSATRA_FELogin_Error("Dummy").GetType Then
+                    If ex.InnerException.GetType Is GetType(DALSATRA_FELogin_Error) Then
                         oError = ex.InnerException
                         Throw ex.InnerException
                     End If

@@ -159,7 +159,7 @@ Partial Public Class FE_Login
             ns.Add("", "")
             ' CPBT 0 gives an empty prefix, so the file is named "_TA.xml". CPBT 12 gives
             ' "12_TA.xml".
-            Dim vCPBT As String = New String(CType(IIf(CPBT = 0, "", CPBT.ToString), Char()))
+            Dim vCPBT As String = If(CPBT = 0, "", CPBT.ToString)
 
             Dim xmls As XmlSerializer = New XmlSerializer(oType)
             ' With a blank Serializar, no file is written and FE_Registro never receives the XML
@@ -384,9 +384,8 @@ Partial Public Class FE_Login
                 lcPB.Hide()
                 If excepcionAlObtenerTicket.InnerException Is Nothing = False Then
                     ' Only an inner exception of exactly the DALSATRA_FELogin_Error type is passed
-                    ' on as is. A dummy instance is built just to get that type, and subclasses do
-                    ' not match.
-                    If excepcionAlObtenerTicket.InnerException.GetType Is New DALSATRA.FE.DALSATRA_FELogin_Error("Dummy").GetType Then
+                    ' on as is; subclasses do not match.
+                    If excepcionAlObtenerTicket.InnerException.GetType Is GetType(DALSATRA_FELogin_Error) Then
                         oError = excepcionAlObtenerTicket.InnerException
                         Throw excepcionAlObtenerTicket.InnerException
                     End If

@@ -215,7 +215,7 @@ Public Class FE_LoginTicket
         Try
             Dim xmlnsEmpty As New System.Xml.Serialization.XmlSerializerNamespaces
             ' CPBT 0 gives file "_Nombre.xml", while CPBT 1 gives "1_Nombre.xml".
-            Dim Directorio As String = New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim Directorio As String = If(CPBT = 0, "", CPBT.ToString)
             Dim writer As New System.Xml.Serialization.XmlSerializer(oType)
             ' Dumps happen only when Serializar names a directory. If Serializar is Nothing, Trim
             ' throws, the outer catch swallows it, and nothing is written.

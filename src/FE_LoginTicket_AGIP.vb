@@ -220,7 +220,7 @@ Public Class FE_LoginTicket_AGIP
     Sub Salida_Serializar(ByVal oSalida As Object, ByVal oType As Type, ByVal Nombre As String, CPBT As Integer, Tipo As Integer)
         Try
             Dim namespaces As New XmlSerializerNamespaces
-            Dim Numero As New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim Numero As String = If(CPBT = 0, "", CPBT.ToString)
             Dim x As New XmlSerializer(oType)
             ' If Serializar is Nothing, Trim throws, and the outer Catch silently skips the dump.
             If Serializar.Trim.Length > 0 Then

@@ -207,7 +207,7 @@ Public Class DALSATRA_WSPSA5
             Dim Namespace_Default As New XmlSerializerNamespaces()
             ' An empty prefix still leaves the underscore. CPBT 12 with Nombre "Pedido" gives
             ' "12_Pedido.xml", and CPBT 0 gives "_Pedido.xml".
-            Dim Prefijo As String = New String(IIf(CPBT = 0, "", CPBT.ToString))
+            Dim Prefijo As String = If(CPBT = 0, "", CPBT.ToString)
             '   Serializador.
             Dim oSerializer As New XmlSerializer(oType)
             ' With a blank Serializar folder nothing is written and nothing is passed to
