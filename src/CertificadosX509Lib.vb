@@ -100,7 +100,6 @@ Public Class CertificadosX509Lib
             Else
                 Try
                     objCert.Import(My.Computer.FileSystem.ReadAllBytes(argArchivo), xPass, X509KeyStorageFlags.Exportable)
-                    xPass = xPass
                     xError = ""
                 Catch ex As Exception
                     objCert.Import(My.Computer.FileSystem.ReadAllBytes(argArchivo))
@@ -112,8 +111,7 @@ Public Class CertificadosX509Lib
         Catch excepcionAlImportarCertificado As Exception
             xError = "***Error al obtener certificado: ObtieneCertificadoDesdeArchivo(" + argArchivo + "): " + _
                             excepcionAlImportarCertificado.Message + " " + excepcionAlImportarCertificado.StackTrace
-            Dim NEx As New Exception(xError)
-            Throw NEx
+            Throw New Exception(xError)
         End Try
     End Function ' ObtieneCertificadoDesdeArchivo
     ''' <summary>
@@ -171,8 +169,7 @@ Public Class CertificadosX509Lib
         Catch ex As Exception
             ' Manejo genérico de excepciones inesperadas
             xError = $"***Error al obtener certificado desde archivo {argArchivo}: {ex.Message} {ex.StackTrace}"
-            Dim nuevoException As New Exception(xError, ex)
-            Throw nuevoException
+            Throw New Exception(xError, ex)
         End Try
     End Function
 

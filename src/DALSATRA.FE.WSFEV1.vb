@@ -303,7 +303,6 @@ Partial Public Class DALSATRA_WSFEV1
         Dim xSalida As Int32 = -1
         Try
             Dim x As Process = Process.Start(startInfo)
-            FE_Ejecutar_Externo = x.Id
             ' Both streams are drained, so the tool never blocks on a full pipe.
             x.BeginOutputReadLine()
             x.BeginErrorReadLine()

@@ -108,12 +108,10 @@ Public Class DALSATRA_FERemito_Electronico
         ' Logs the command line with the password masked.
         Me.Guardar_Log(lParam_Externo & "  /Usuario " & xUsuario & " /Pass ***** /Archivo " & xArchivo)
 
-        Dim pid As Integer
         Dim p As System.Diagnostics.Process
         Dim lExitCode As Integer = -1
         Try
             p = System.Diagnostics.Process.Start(PI)
-            pid = p.Id
             ' Both streams are drained, so the tool never blocks on a full pipe.
             p.BeginOutputReadLine()
             p.BeginErrorReadLine()

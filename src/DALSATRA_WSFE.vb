@@ -122,7 +122,6 @@ Public Class DALSATRA_WSFE
 
         Dim oCPBT As New WSFE.FELastCMPtype
         Dim Salida As New WSFE.FERecuperaLastCMPResponse
-        Dim NroAutorizacion As New WSFE.FEUltNroResponse
         '' Llave de acceso...
         objFEAuthRequest.Cuit = Cuit_Emisor
 

@@ -383,7 +383,6 @@ Public Class DALSATRA_WSFEX
         xFCE_CAE = 0
 
         oWSFEX.Url = WS_URL
-        oWSFEX.Url = WS_URL
         oFEXAuthRequest.Cuit = sCuit
 
         oReq.Tipo_cbte = nTipo_cbte

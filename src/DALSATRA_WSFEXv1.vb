@@ -366,7 +366,6 @@ Public Class DALSATRA_WSFEXv1
         xFCE_ID = 0
         xFCE_CAE = 0
         oWSFEX.Url = WS_URL
-        oWSFEX.Url = WS_URL
         oFEXAuthRequest.Cuit = CLng(sCuit)
 
 

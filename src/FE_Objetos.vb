@@ -382,7 +382,6 @@ Public Class DALSATRA_FEARBA_IIBB_Pedido
             ' written.
             SetHash(xArchivo, True)
         Catch ex As Exception
-            Dim stop_a As Integer = 1
             Throw
         End Try
         Return Serializado
@@ -550,7 +549,6 @@ End Class
 
         Procesos.ResponseToFile(xArchivo, archivoRequest)
         Dim pResp As StreamReader = New StreamReader(xArchivo)
-        Dim xNextLine As String
         Dim xInfo As New System.IO.FileInfo(xArchivo)
         ' The "#" format prints nothing for zero, so an empty download shows a blank size.
         ' Group separators follow the current culture, so 1234567 shows as "1,234,567" under
@@ -710,7 +708,6 @@ End Class
                     Errores.Leer(xChild)
 
             End Select
-            Dim stop_a As Integer = 1
         Next
     End Sub
 End Class

@@ -17,7 +17,6 @@ Public Class FE_Serializaciones
         Return Obtener_Objeto(Leer_Serializacion(xFile), oType)
     End Function
     Public Function Obtener_Objeto(xXML As String, oType As Type) As Object
-        Dim x As New System.Xml.Serialization.XmlSerializerNamespaces
         Dim s As New System.Xml.Serialization.XmlSerializer(oType)
         Dim r As New IO.StringReader(xXML)
         Dim oSalida As Object
