@@ -310,15 +310,13 @@ Option Explicit On
             If oCPBT.Opcionales.Count > 0 Then
                 ' Creates a typed Opcional array with one slot per entry in oCPBT.Opcionales.
                 oOpcionales = Array.CreateInstance(GetType(WSBFEv1.Opcional), oCPBT.Opcionales.Count)
-                Dim oTributo As WSBFEv1.Opcional
+                Dim oOpcional As WSBFEv1.Opcional
                 Dim i_Opc As Integer = 0
                 For Each oOpc As Object In oCPBT.Opcionales
-                    oTributo = New WSBFEv1.Opcional
-                    With oOpcionales
-                        oTributo.Id = oOpc.id
-                        oTributo.Valor = oOpc.Valor
-                    End With
-                    oOpcionales(i_Opc) = oTributo
+                    oOpcional = New WSBFEv1.Opcional
+                    oOpcional.Id = oOpc.id
+                    oOpcional.Valor = oOpc.Valor
+                    oOpcionales(i_Opc) = oOpcional
                     i_Opc += 1
                 Next
                 If i_Opc > 0 Then Solic.Opcionales = oOpcionales 'EPA-1017

@@ -113,10 +113,10 @@ Public Class DALSATRA_WSFECRED
 
             ' With a blank folder nothing is written or registered.
             If Serializar.Trim.Length > 0 Then
-                Dim lSerializar As System.IO.StreamWriter
+                Dim lArchivo As System.IO.StreamWriter
                 ' The file is overwritten on each call with the same CPBT and name, so only the
                 ' latest request or response of each type is kept.
-                lSerializar = New System.IO.StreamWriter(
+                lArchivo = New System.IO.StreamWriter(
                                 IO.Path.Combine(Serializar,
                                     lNombre_C & "_" & Nombre) & ".xml")
                 '
@@ -126,11 +126,11 @@ Public Class DALSATRA_WSFECRED
                 '
                 Dim lXML As String
                 Try
-                    lSerializador.Serialize(lSerializar, oSalida,
+                    lSerializador.Serialize(lArchivo, oSalida,
                                                 lSerializador_Namespace)
                     lSerializador.Serialize(lWriter, oSalida,
                                                 lSerializador_Namespace)
-                    lSerializar.Close()
+                    lArchivo.Close()
                     lXML = lWriter.ToString
                     lWriter.Close()
                     ' FE_Registro is untyped, so Registrar is bound late at run time. An object
@@ -143,7 +143,7 @@ Public Class DALSATRA_WSFECRED
                     End If
                 Catch ex As System.Exception
                     Try
-                        lSerializar.Close()
+                        lArchivo.Close()
                     Catch ex2 As System.Exception
                     End Try
                     Try

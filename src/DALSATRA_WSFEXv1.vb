@@ -193,28 +193,28 @@ Public Class DALSATRA_WSFEXv1
         End Set
     End Property
     Function FE_Ultimo_Comprobante(ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByRef dFecha As Date, ByRef nUltimo As Integer) As WSFEXv1.FEXResponseLast_CMP
-        Dim oComprobantesxAutorizar As New ClsFEX_LastCMP
-        Dim oFE_Auth As New FEXResponseLast_CMP
+        Dim oLastCMP As New ClsFEX_LastCMP
+        Dim oResp As New FEXResponseLast_CMP
         oWSFEX.Url = WS_URL
         ' Token and Sign come from the shared auth request, so Login_Ticket must be set before
         ' this call.
-        oComprobantesxAutorizar.Sign = oFEXAuthRequest.Sign
-        oComprobantesxAutorizar.Token = oFEXAuthRequest.Token
+        oLastCMP.Sign = oFEXAuthRequest.Sign
+        oLastCMP.Token = oFEXAuthRequest.Token
         ' CLng throws before the Try when Cuit_Emisor is not numeric, so that error reaches the
         ' caller.
-        oComprobantesxAutorizar.Cuit = CLng(Cuit_Emisor)
-        oComprobantesxAutorizar.Cbte_Tipo = CType(nTipo_cbte, Short)
-        oComprobantesxAutorizar.Pto_venta = nPtoVta
-        Salida_Serializar(oComprobantesxAutorizar, GetType(ClsFEX_LastCMP), "Ult_CPBT_Pedido")
+        oLastCMP.Cuit = CLng(Cuit_Emisor)
+        oLastCMP.Cbte_Tipo = CType(nTipo_cbte, Short)
+        oLastCMP.Pto_venta = nPtoVta
+        Salida_Serializar(oLastCMP, GetType(ClsFEX_LastCMP), "Ult_CPBT_Pedido")
         Try
-            oFE_Auth = oWSFEX.FEXGetLast_CMP(oComprobantesxAutorizar)
-            Salida_Serializar(oFE_Auth, GetType(FEXResponseLast_CMP), "Ult_CPBT_Respuesta")
-            nUltimo = CType(oFE_Auth.FEXResult_LastCMP.Cbte_nro, Integer)
+            oResp = oWSFEX.FEXGetLast_CMP(oLastCMP)
+            Salida_Serializar(oResp, GetType(FEXResponseLast_CMP), "Ult_CPBT_Respuesta")
+            nUltimo = CType(oResp.FEXResult_LastCMP.Cbte_nro, Integer)
             ' Only a positive last number carries a date; with no earlier invoice dFecha is left
             ' as the caller passed it.
             If nUltimo > 0 Then
                 Try
-                    Dim sFecha As String = oFE_Auth.FEXResult_LastCMP.Cbte_fecha
+                    Dim sFecha As String = oResp.FEXResult_LastCMP.Cbte_fecha
                     ' The service returns the date as yyyyMMdd, and it is rearranged to dd/MM/yyyy
                     ' and read that way in every culture. A parse failure is ignored and dFecha
                     ' keeps the caller's value.
@@ -223,7 +223,7 @@ Public Class DALSATRA_WSFEXv1
                 Catch ex As Exception
                 End Try
             End If
-            Return oFE_Auth
+            Return oResp
         Catch ex As Exception
 
         End Try
@@ -359,8 +359,8 @@ Public Class DALSATRA_WSFEXv1
     End Function
 
     Function FE_Comprobantes_Anteriores(ByVal sCuit As String, ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer, ByVal Cbte_nro As Integer, ByRef oCPBT As Object, ByRef xFCE_ID As Integer, ByRef xFCE_CAE As Long, ByRef xFCE_Venc As Date) As FEXGetCMPResponse
-        Dim oComprobantesxAutorizar As New WSFEXv1.ClsFEXGetCMP
-        Dim oFE_Auth As New WSFEXv1.FEXGetCMPResponse
+        Dim oGetCMP As New WSFEXv1.ClsFEXGetCMP
+        Dim oResp As New WSFEXv1.FEXGetCMPResponse
         ' Both are reset, so a failed call or conversion leaves them at 0. xFCE_Venc is not reset
         ' and keeps the caller's value.
         xFCE_ID = 0
@@ -369,21 +369,21 @@ Public Class DALSATRA_WSFEXv1
         oFEXAuthRequest.Cuit = CLng(sCuit)
 
 
-        With oComprobantesxAutorizar
+        With oGetCMP
             .Cbte_tipo = CType(nTipo_cbte, Short)
             .Punto_vta = nPtoVta
             .Cbte_nro = Cbte_nro
         End With
-        Salida_Serializar(oComprobantesxAutorizar, GetType(ClsFEXGetCMP), "CPBT_Anterior", Cbte_nro)
+        Salida_Serializar(oGetCMP, GetType(ClsFEXGetCMP), "CPBT_Anterior", Cbte_nro)
         Try
-            oFE_Auth = oWSFEX.FEXGetCMP(oFEXAuthRequest, oComprobantesxAutorizar)
-            Salida_Serializar(oFE_Auth, GetType(FEXGetCMPResponse), "CPBT_Anterior_Respuesta", Cbte_nro)
+            oResp = oWSFEX.FEXGetCMP(oFEXAuthRequest, oGetCMP)
+            Salida_Serializar(oResp, GetType(FEXGetCMPResponse), "CPBT_Anterior_Respuesta", Cbte_nro)
 
             Try
                 ' A failed conversion skips the remaining lines; values already assigned stay.
-                xFCE_ID = CType(oFE_Auth.FEXResultGet.Id, Integer)
-                xFCE_Venc = Date.ParseExact(oFE_Auth.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
-                xFCE_CAE = CType(oFE_Auth.FEXResultGet.Cae, Long)
+                xFCE_ID = CType(oResp.FEXResultGet.Id, Integer)
+                xFCE_Venc = Date.ParseExact(oResp.FEXResultGet.Fch_venc_Cae, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+                xFCE_CAE = CType(oResp.FEXResultGet.Cae, Long)
 
             Catch ex As Exception
 
@@ -393,36 +393,36 @@ Public Class DALSATRA_WSFEXv1
             ' Nothing.
             If Not oCPBT Is Nothing Then
                 With oCPBT
-                    .ID = oFE_Auth.FEXResultGet.Id
-                    .Fecha_cbte = Date.ParseExact(oFE_Auth.FEXResultGet.Fecha_cbte, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
-                    .Tipo_cbte = oFE_Auth.FEXResultGet.Cbte_tipo
-                    .Punto_vta = oFE_Auth.FEXResultGet.Punto_vta
-                    .Cbte_nro = oFE_Auth.FEXResultGet.Cbte_nro
-                    .Tipo_expo = oFE_Auth.FEXResultGet.Tipo_expo
+                    .ID = oResp.FEXResultGet.Id
+                    .Fecha_cbte = Date.ParseExact(oResp.FEXResultGet.Fecha_cbte, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+                    .Tipo_cbte = oResp.FEXResultGet.Cbte_tipo
+                    .Punto_vta = oResp.FEXResultGet.Punto_vta
+                    .Cbte_nro = oResp.FEXResultGet.Cbte_nro
+                    .Tipo_expo = oResp.FEXResultGet.Tipo_expo
 
-                    .Permiso_existente = oFE_Auth.FEXResultGet.Permiso_existente
-                    .Dst_cmp = oFE_Auth.FEXResultGet.Dst_cmp
-                    .Cliente = oFE_Auth.FEXResultGet.Cliente
-                    .Cuit_pais_cliente = oFE_Auth.FEXResultGet.Cuit_pais_cliente
+                    .Permiso_existente = oResp.FEXResultGet.Permiso_existente
+                    .Dst_cmp = oResp.FEXResultGet.Dst_cmp
+                    .Cliente = oResp.FEXResultGet.Cliente
+                    .Cuit_pais_cliente = oResp.FEXResultGet.Cuit_pais_cliente
 
 
-                    .Domicilio_cliente = oFE_Auth.FEXResultGet.Domicilio_cliente
-                    .Id_impositivo = oFE_Auth.FEXResultGet.Id_impositivo
-                    .Moneda_Id = oFE_Auth.FEXResultGet.Moneda_Id
-                    .Moneda_ctz = oFE_Auth.FEXResultGet.Moneda_ctz
-                    .Obs_comerciales = oFE_Auth.FEXResultGet.Obs_comerciales
-                    .Imp_total = oFE_Auth.FEXResultGet.Imp_total
-                    .Obs = oFE_Auth.FEXResultGet.Obs
-                    .Forma_pago = oFE_Auth.FEXResultGet.Forma_pago
-                    .Incoterms = oFE_Auth.FEXResultGet.Incoterms
-                    .Incoterms_Ds = oFE_Auth.FEXResultGet.Incoterms_Ds
-                    .Idioma_cbte = oFE_Auth.FEXResultGet.Idioma_cbte
+                    .Domicilio_cliente = oResp.FEXResultGet.Domicilio_cliente
+                    .Id_impositivo = oResp.FEXResultGet.Id_impositivo
+                    .Moneda_Id = oResp.FEXResultGet.Moneda_Id
+                    .Moneda_ctz = oResp.FEXResultGet.Moneda_ctz
+                    .Obs_comerciales = oResp.FEXResultGet.Obs_comerciales
+                    .Imp_total = oResp.FEXResultGet.Imp_total
+                    .Obs = oResp.FEXResultGet.Obs
+                    .Forma_pago = oResp.FEXResultGet.Forma_pago
+                    .Incoterms = oResp.FEXResultGet.Incoterms
+                    .Incoterms_Ds = oResp.FEXResultGet.Incoterms_Ds
+                    .Idioma_cbte = oResp.FEXResultGet.Idioma_cbte
 
 
                 End With
             End If
 
-            Return oFE_Auth
+            Return oResp
         Catch ex As Exception
             Throw ex
         End Try

@@ -215,18 +215,18 @@ Public Class FE_LoginTicket
         Try
             Dim xmlnsEmpty As New System.Xml.Serialization.XmlSerializerNamespaces
             ' CPBT 0 gives file "_Nombre.xml", while CPBT 1 gives "1_Nombre.xml".
-            Dim Directorio As String = If(CPBT = 0, "", CPBT.ToString)
-            Dim writer As New System.Xml.Serialization.XmlSerializer(oType)
+            Dim Prefijo As String = If(CPBT = 0, "", CPBT.ToString)
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(oType)
             ' Dumps happen only when Serializar names a directory. If Serializar is Nothing, Trim
             ' throws, the outer catch swallows it, and nothing is written.
             If Serializar.Trim.Length() > 0 Then
-                Dim xSalida As System.IO.StreamWriter = New System.IO.StreamWriter(IO.Path.Combine(Serializar, Directorio + "_" + Nombre) + ".xml")
+                Dim xSalida As System.IO.StreamWriter = New System.IO.StreamWriter(IO.Path.Combine(Serializar, Prefijo + "_" + Nombre) + ".xml")
                 Dim plainTextWriter As System.IO.StringWriter = New System.IO.StringWriter()
                 Try
                     ' The object is serialized twice, once to the file and once to a string for
                     ' the registry.
-                    writer.Serialize(xSalida, oSalida, xmlnsEmpty)
-                    writer.Serialize(plainTextWriter, oSalida, xmlnsEmpty)
+                    serializer.Serialize(xSalida, oSalida, xmlnsEmpty)
+                    serializer.Serialize(plainTextWriter, oSalida, xmlnsEmpty)
                     xSalida.Close()
                     Dim sData As String = plainTextWriter.ToString()
                     plainTextWriter.Close()

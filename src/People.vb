@@ -5,25 +5,25 @@ Imports System.Collections
 <ComClass()> _
 Public Class People
     Implements IEnumerable
-    Private _people2() As Person 
+    Private _peopleArray() As Person 
 
     ''' <summary>
     ''' The items are copied into a private array, so later changes to the caller's array slots are
     ''' not seen. An empty array gives an empty list. Nothing throws.
     ''' </summary>
     Public Sub New (ByVal pArray() As Person)
-      _people2 = New Person (pArray.Length-1) {}
+      _peopleArray = New Person (pArray.Length-1) {}
 
       Dim i As Integer 
       For i=0 To pArray.Length-1 
-         _people2(i) = pArray(i)
+         _peopleArray(i) = pArray(i)
       Next i 
    End Sub
 
    Public Function GetEnumerator() As IEnumerator _
                        Implements IEnumerable.GetEnumerator 
       ' Each For Each gets a fresh enumerator over the same internal array.
-      Return New PeopleEnum(_people2)
+      Return New PeopleEnum(_peopleArray)
    End Function 
 End Class
 
