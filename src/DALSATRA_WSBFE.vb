@@ -9,8 +9,8 @@ Public Class DALSATRA_WSBFE
 
     Public lLogin_Ticket As FE_LoginTicket
 
-    Private oWSBFE As New WSBFE.Service
-    Private oBFEAuthRequest As New WSBFE.ClsBFEAuthRequest
+    Private oWSBFE As New WSBFEv1.Service
+    Private oBFEAuthRequest As New WSBFEv1.ClsBFEAuthRequest
 
     Private lCuit_Emisor As String
     Property Cuit_Emisor As String
@@ -58,9 +58,9 @@ Public Class DALSATRA_WSBFE
     ''' value.
     ''' </summary>
     Function FE_Ultimo_Comprobante(ByVal nTipo_cbte As Integer, ByVal nPtoVta As Integer,
-                                   ByRef dFecha As DateTime, ByRef nUltimo As Integer) As WSBFE.BFEResponseLast_CMP
-        Dim oLast_CBTE As New WSBFE.ClsBFE_LastCMP
-        Dim oRta As New WSBFE.BFEResponseLast_CMP
+                                   ByRef dFecha As DateTime, ByRef nUltimo As Integer) As WSBFEv1.BFEResponseLast_CMP
+        Dim oLast_CBTE As New WSBFEv1.ClsBFE_LastCMP
+        Dim oRta As New WSBFEv1.BFEResponseLast_CMP
 
         oLast_CBTE.Sign = oBFEAuthRequest.Sign
         oLast_CBTE.Token = oBFEAuthRequest.Token
@@ -85,12 +85,12 @@ Public Class DALSATRA_WSBFE
         End Try
     End Function
 
-    Function FE_Procesar_CPBT(ByVal oCPBT As Object) As WSBFE.BFEResponseAuthorize
+    Function FE_Procesar_CPBT(ByVal oCPBT As Object) As WSBFEv1.BFEResponseAuthorize
 
-        Dim oBFERequest As New WSBFE.ClsBFERequest
+        Dim oBFERequest As New WSBFEv1.ClsBFERequest
         ' With no items the array stays one element long holding Nothing, and that is what is
         ' sent.
-        Dim aItem(0) As WSBFE.Item
+        Dim aItem(0) As WSBFEv1.Item
 
         ' The CUIT comes from the voucher, not Cuit_Emisor. Late-bound errors in this mapping are
         ' outside the Try and reach the caller.
@@ -122,7 +122,7 @@ Public Class DALSATRA_WSBFE
         For Each oCBTE In oCPBT.Items
             ' Grows the array by one slot per item so its length equals the item count.
             ReDim Preserve aItem(i)
-            aItem(i) = New WSBFE.Item
+            aItem(i) = New WSBFEv1.Item
             With aItem(i)
                 .Pro_codigo_ncm = oCBTE.Pro_codigo_ncm
                 .Pro_codigo_sec = oCBTE.Pro_codigo_sec
@@ -141,7 +141,7 @@ Public Class DALSATRA_WSBFE
 
         Try
             ' This class neither saves XML nor shows progress.
-            Dim oSalida As WSBFE.BFEResponseAuthorize = oWSBFE.BFEAuthorize(oBFEAuthRequest, oBFERequest)
+            Dim oSalida As WSBFEv1.BFEResponseAuthorize = oWSBFE.BFEAuthorize(oBFEAuthRequest, oBFERequest)
             Return oSalida
         Catch ex As Exception
             Throw New DALSATRA_FEWS_Error(DALSATRA_FEWS_Error_Codes.GESFE_ErrWS_Generico, ex)
