@@ -526,7 +526,7 @@ End Class
         xSolicitud.fechaHasta = xFechaHasta.ToString("yyyyMMdd")
 
         ' xPath is ByRef and comes back as the renamed file. This call must therefore run
-        ' before xFile.value is set at 470.
+        ' before xFile.value is set below.
         xSolicitud.Serializar(xPath, True)
 
         xSol.name = "user"

@@ -838,7 +838,7 @@ Namespace WSBFEv1
     Public Class ClsBFEResponse_Opc
         
         ''' <summary>
-        ''' Unlike the other lookup ids, which are Short, Opc_Id is a String, the same type as
+        ''' Unlike most lookup ids, which are Short, Opc_Id is a String, the same type as
         ''' Opcional.Id, so the two compare without conversion.
         ''' </summary>
         Private opc_IdField As String

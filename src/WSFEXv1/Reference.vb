@@ -11,7 +11,7 @@ Imports System.Xml.Serialization
 Namespace WSFEXv1
     
     ''' <summary>
-    ''' Event data handed to handlers when the background last-invoice-number call finishes. The
+    ''' Event data handed to handlers when the background FEXGetLast_ID (last request Id) call finishes. The
     ''' attribute marks this class as generated, so edits made by hand are lost when the service
     ''' reference is regenerated.
     ''' </summary>
